@@ -1,0 +1,90 @@
+Imports System.Data
+Imports System.Data.SqlClient
+Imports Comunes.Enter.Util.Comunes.FuncionesComunes
+Imports System
+Imports BusinessObjects
+
+''' <summary>
+''' Template lines for journal entries, keyed by NUMERO and REGLON like DETASIENTOS. There is no
+''' TASA column, and MONTO may be null here.
+''' </summary>
+Public Class DETASIENTOSMODELOS
+   Inherits Tabla
+
+   Public NUMERO_ As Integer
+   Public REGLON_ As Int16
+   Public CUENTA_ As String =""
+   Public TIPO_ As String =""
+   Public MONTO_ As Decimal
+   Public OBSERV_ As String =""
+   Public CENCOS_ As Int16
+
+   ''' <summary>
+   ''' Clears the table first, so afterwards it holds one row from the fields. MONTO and OBSERV are
+   ''' written as 0 and "" rather than DBNull.
+   ''' </summary>
+   Public Overrides Sub SetTable()
+      Rows.Clear()
+      Dim R As DataRow = NewRow
+      R.Item("NUMERO") = NUMERO_
+      R.Item("REGLON") = REGLON_
+      R.Item("CUENTA") = CUENTA_
+      R.Item("TIPO") = TIPO_
+      R.Item("MONTO") = MONTO_
+      R.Item("OBSERV") = OBSERV_
+      R.Item("CENCOS") = CENCOS_
+      Rows.Add(R)
+   End Sub
+
+   Public Overrides Sub SetProperty(Optional ByRef R As DataRow = Nothing)
+      Try
+         ' With no row given, the first row is read. If the table is empty, nothing is assigned
+         ' and no error reaches the caller.
+         If R Is Nothing Then R = Rows(0)
+         NUMERO_ = NNInt32(R.Item("NUMERO"))
+         REGLON_ = NNInt16(R.Item("REGLON"))
+         CUENTA_ = NNString(R.Item("CUENTA"))
+         TIPO_ = NNString(R.Item("TIPO"))
+         MONTO_ = NNDecimal(R.Item("MONTO"))
+         OBSERV_ = NNString(R.Item("OBSERV"))
+         CENCOS_ = NNInt16(R.Item("CENCOS"))
+      Catch ex As Exception
+
+      End Try
+   End Sub 'Set property
+
+   Public Sub New(Optional ByRef ENr As Entorno = Nothing)
+      MyBase.New(ENr)
+
+      TableName = "DETASIENTOSMODELOS"
+
+      Columns.Add("NUMERO", Type.GetType("System.Int32"))
+      Columns("NUMERO").AllowDBNull = False
+      Columns.Add("REGLON", Type.GetType("System.Int16"))
+      Columns("REGLON").AllowDBNull = False
+      Columns.Add("CUENTA", Type.GetType("System.String"))
+      Columns("CUENTA").AllowDBNull = False
+      Columns("CUENTA").MaxLength = 12
+      Columns.Add("TIPO", Type.GetType("System.String"))
+      Columns("TIPO").AllowDBNull = False
+      Columns("TIPO").MaxLength = 1
+      Columns.Add("MONTO", Type.GetType("System.Decimal"))
+      Columns("MONTO").AllowDBNull = True
+      Columns.Add("OBSERV", Type.GetType("System.String"))
+      Columns("OBSERV").AllowDBNull = True
+      Columns("OBSERV").MaxLength = 50
+      Columns.Add("CENCOS", Type.GetType("System.Int16"))
+      Columns("CENCOS").AllowDBNull = False
+      Dim Cols(0) As DataColumn
+      Cols(0) = Columns("NUMERO")
+      ReDim Preserve Cols(1)
+      Cols(1) = Columns("REGLON")
+      PrimaryKey = Cols
+
+      Columns("CUENTA").ExtendedProperties.Add("TF->PLANCUENTAS", "CUENTA")
+      ' NUMERO points to the template header table, not to ASIENTOS.
+      Columns("NUMERO").ExtendedProperties.Add("TF->ASIENTOSMODELOS", "NUMERO")
+      Columns("CENCOS").ExtendedProperties.Add("TF->CENTROS_COSTO", "NUMERO")
+   End Sub
+
+End Class

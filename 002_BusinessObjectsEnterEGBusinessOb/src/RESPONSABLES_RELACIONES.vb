@@ -1,0 +1,59 @@
+Option Strict Off
+Option Explicit On 
+
+Imports Comunes.Enter.Util.Comunes.FuncionesComunes
+
+''' <summary>
+''' One number-and-name record, stored as the table's single row keyed by NUMERO.
+''' </summary>
+Public Class RESPONSABLES_RELACIONES
+    Inherits Tabla
+
+    Public NUMERO_ As Short
+    Public NOMBRE_ As String
+
+
+    Public Overrides Sub SetTable()
+        Rows.Clear()
+        Dim NewDataRow As DataRow
+        NewDataRow = NewRow()
+        NewDataRow("NUMERO") = NUMERO_
+        NewDataRow("NOMBRE") = NOMBRE_
+        Rows.Add(NewDataRow)
+    End Sub
+
+    ''' <summary>
+    ''' With no row given, uses Rows(0). An empty table throws inside and is silently ignored.
+    ''' </summary>
+    Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
+        Try
+            If (r Is Nothing) Then r = Rows(0)
+            NUMERO_ = NNInt16(r("NUMERO"))
+            NOMBRE_ = NNString(r("NOMBRE"))
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub New(Optional ByRef ENr As Entorno = Nothing)
+        MyBase.New(ENr)
+
+        Dim cc As DataColumn()
+
+        TableName = "RESPONSABLES_RELACIONES"
+
+        Columns.Add("NUMERO", System.Type.GetType("System.Int16"))
+        Columns("NUMERO").AllowDBNull = False
+
+        Columns.Add("NOMBRE", System.Type.GetType("System.String"))
+        ' NOMBRE may be DBNull in a loaded row, yet SetTable writes "" unless the field has
+        ' been changed.
+        Columns("NOMBRE").AllowDBNull = True
+        Columns("NOMBRE").MaxLength = 40
+        NOMBRE_ = ""
+
+        ReDim Preserve cc(0)
+        cc(0) = Columns("NUMERO")
+
+        PrimaryKey = cc
+    End Sub
+End Class
