@@ -34,7 +34,7 @@ Public Class Entorno
         Return dt
     End Function
 
-    Public Function QueryFillSchema(ByVal str As String) As DataTable
+    Public Function QueryFillSchema(ByVal str As String) As DataTable Implements IEntorno.QueryFillSchema
         Dim dt As New DataTable
         db.QueryFillSchema(str, dt)
         Return dt

@@ -52,7 +52,8 @@ Public Class SQL
     End Function
 
     Public Function GetPoolCount() As Integer
-        Return FbConnection.GetPooledConnectionCount(cn)
+        ' FirebirdClient 10 no longer tells the size of a pool: this counts the connection held here.
+        Return If(cn.State = ConnectionState.Open, 1, 0)
     End Function
 
     Public Sub BorrarPool()

@@ -299,6 +299,47 @@ Namespace Global.BusinessObjects.Wsfe
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://ar.gov.afip.dif.facturaelectronica/")>  _
+    Public Class FEResponse
+		
+		Private fecRespField As FECabeceraResponse
+		
+		Private fedRespField() As FEDetalleResponse
+		
+		Private rErrorField As vError
+		
+		Public Property FecResp() As FECabeceraResponse
+			Get
+				Return Me.fecRespField
+			End Get
+			Set
+				Me.fecRespField = value
+			End Set
+		End Property
+		
+		Public Property FedResp() As FEDetalleResponse()
+			Get
+				Return Me.fedRespField
+			End Get
+			Set
+				Me.fedRespField = value
+			End Set
+		End Property
+		
+		Public Property RError() As vError
+			Get
+				Return Me.rErrorField
+			End Get
+			Set
+				Me.rErrorField = value
+			End Set
+		End Property
+	End Class
+	
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "2.0.50727.832"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://ar.gov.afip.dif.facturaelectronica/")>  _
     Public Class UltNroResponse
 		
 		''' <summary>

@@ -4,7 +4,7 @@ Namespace Enter.Util.Comunes
     ''' No enum in this class defines 0, so a variable of any of these types left at its default
     ''' holds no defined member; check for 0 before casting a number that may be unset.
     ''' </summary>
-    Public Class FuncionesComunes
+    Partial Public Class FuncionesComunes
 
         Public Enum eEstadosCheques As Short
             ecEn_Cartera = 1
