@@ -62,7 +62,8 @@ Public Class SQL
     End Sub
 
     Public Sub AddParameter(ByVal name As String, ByVal value As Object)
-        cmd.Parameters.Add(name, value)
+        ' FirebirdClient 10 refuses a second parameter of one name, so a repeated name takes the new value.
+        If cmd.Parameters.Contains(name) Then cmd.Parameters(name).Value = value Else cmd.Parameters.Add(name, value)
     End Sub
 
     Public Sub ClearAllParameters()

@@ -1,0 +1,47 @@
+''' <summary>
+''' Ayudas de las pruebas: la raiz del repositorio y bases Firebird nuevas hechas con
+''' db/crear_base.sh sobre el servidor que prepara db/setup.sh.
+''' </summary>
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+Public Module Base
+    Public Const CarpetaBases As String = "/var/lib/firebird/3.0/data/"
+    Public Const ClaveSysdba As String = "<db-password>"
+
+    Public Function Raiz() As String
+        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
+            d = d.Parent
+        Loop
+        Return d.FullName
+    End Function
+
+    ''' <summary>Crea (o rehace) la base TEST_nombre.FDB desde db/schema.sql y los datos dados.</summary>
+    Public Function CrearBase(ByVal nombre As String, ByVal ParamArray datos() As String) As String
+        Dim ruta As String = CarpetaBases & "TEST_" & nombre & ".FDB"
+        Dim args As String = "db/crear_base.sh " & ruta
+        For Each d As String In datos
+            args &= " " & d
+        Next
+        Dim p As New ProcessStartInfo("bash", args)
+        p.WorkingDirectory = Raiz()
+        p.UseShellExecute = False
+        p.RedirectStandardError = True
+        Using pr As Process = Process.Start(p)
+            Dim err As String = pr.StandardError.ReadToEnd()
+            pr.WaitForExit()
+            If pr.ExitCode <> 0 Then Throw New Exception("crear_base.sh: " & err)
+        End Using
+        Return ruta
+    End Function
+
+    ''' <summary>Un Entorno conectado como SYSDBA a la base dada.</summary>
+    Public Function Conectar(ByVal ruta As String) As Entorno
+        Dim en As New Entorno
+        en.Server = "localhost"
+        en.Base = ruta
+        en.User = "SYSDBA"
+        en.Pass = ClaveSysdba
+        en.Conectar()
+        Return en
+    End Function
+End Module
