@@ -400,6 +400,7 @@ Public Class frmMainAsistente
 
     Private Sub Tab1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tab1.Click
         If Tab1.SelectedIndex = 1 Then
+            CargoDatosEmpresa()
         End If
     End Sub
 
@@ -463,6 +464,38 @@ Public Class frmMainAsistente
 #End Region
 
     Private Sub cmdGuardar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGuardar.Click
-
+        EN.Server = txtServer.Text
+        EN.Base = txtDataBase.Text
+        EN.User = "SYSDBA"
+        EN.Pass = "<db-password>"
+        Try
+            EN.Conectar()
+            ' Los campos que CargoDatosEmpresa muestra vuelven a la empresa 1; el resto queda igual.
+            Dim Emp As New EMPRESAS(EN)
+            Emp.NUMERO_ = 1
+            Emp.Validar()
+            Emp.NOMBRE_ = txtNombre.Text
+            Emp.DENOMI_ = txtDenomi.Text
+            Emp.DOMICI_ = txtDomici.Text
+            Emp.BARRIO_ = txtBarrio.Text
+            Emp.LOCALI_ = CInt(Val(BILocali.Text))
+            Emp.CODPOS_ = txtCodPos.Text
+            Emp.TELEFO_ = txtTelefo.Text
+            Emp.FAX_ = txtFax.Text
+            Emp.WWW_ = txtWeb.Text
+            Emp.REPRES_ = txtRepres.Text
+            Emp.IDENTI_ = CShort(Val(BIIdenti.Text))
+            Emp.CUIT_ = txtCUIT.Text
+            Emp.REGIVA_ = CShort(Val(BIRegIVA.Text))
+            Emp.REGIBR_ = CShort(Val(BIREGIBr.Text))
+            Emp.REGGAN_ = CShort(Val(BIRegGan.Text))
+            Emp.INGBRU_ = txtNroIBr.Text
+            Emp.MUNICI_ = txtNroMun.Text
+            Emp.FECALT_ = DPFecAlt.Value
+            Emp.Modificar()
+            MsgBox("Datos de la empresa grabados.", MsgBoxStyle.Information)
+        Catch ex As Exception
+            MsgBox("No se pudo grabar la empresa: " + ex.Message, MsgBoxStyle.Critical)
+        End Try
     End Sub
 End Class
