@@ -320,8 +320,13 @@ Public Class SQL
         Dim dr As DataRow
 
         For Each dr In dtColl.Rows
-            dtTemp = cn.GetSchema(dr("CollectionName").ToString)
-            dsSchema.Tables.Add(dtTemp)
+            ' FirebirdClient 10 can't read FunctionArguments while a UDF such as ib_udf's SUBSTR
+            ' has null precisions; a collection it can't read is left out.
+            Try
+                dtTemp = cn.GetSchema(dr("CollectionName").ToString)
+                dsSchema.Tables.Add(dtTemp)
+            Catch ex As InvalidCastException
+            End Try
         Next
         Return dsSchema
     End Function
