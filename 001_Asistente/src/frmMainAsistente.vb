@@ -463,6 +463,15 @@ Public Class frmMainAsistente
     End Sub
 #End Region
 
+    ''' <summary>
+    ''' Al elegir un ítem de la lista el texto queda con el nombre y el código en el Name del ítem;
+    ''' si no, el texto es el código.
+    ''' </summary>
+    Private Function CodigoBuscado(ByVal bi As UtilControl.BuscadorIncremental) As Integer
+        If bi.UltimoItemSeleccionado IsNot Nothing AndAlso bi.UltimoItemSeleccionado.Tag.ToString = bi.Text Then Return CInt(bi.UltimoItemSeleccionado.Name)
+        Return CInt(Val(bi.Text))
+    End Function
+
     Private Sub cmdGuardar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGuardar.Click
         EN.Server = txtServer.Text
         EN.Base = txtDataBase.Text
@@ -478,17 +487,17 @@ Public Class frmMainAsistente
             Emp.DENOMI_ = txtDenomi.Text
             Emp.DOMICI_ = txtDomici.Text
             Emp.BARRIO_ = txtBarrio.Text
-            Emp.LOCALI_ = CInt(Val(BILocali.Text))
+            Emp.LOCALI_ = CInt(CodigoBuscado(BILocali))
             Emp.CODPOS_ = txtCodPos.Text
             Emp.TELEFO_ = txtTelefo.Text
             Emp.FAX_ = txtFax.Text
             Emp.WWW_ = txtWeb.Text
             Emp.REPRES_ = txtRepres.Text
-            Emp.IDENTI_ = CShort(Val(BIIdenti.Text))
+            Emp.IDENTI_ = CShort(CodigoBuscado(BIIdenti))
             Emp.CUIT_ = txtCUIT.Text
-            Emp.REGIVA_ = CShort(Val(BIRegIVA.Text))
-            Emp.REGIBR_ = CShort(Val(BIREGIBr.Text))
-            Emp.REGGAN_ = CShort(Val(BIRegGan.Text))
+            Emp.REGIVA_ = CShort(CodigoBuscado(BIRegIVA))
+            Emp.REGIBR_ = CShort(CodigoBuscado(BIREGIBr))
+            Emp.REGGAN_ = CShort(CodigoBuscado(BIRegGan))
             Emp.INGBRU_ = txtNroIBr.Text
             Emp.MUNICI_ = txtNroMun.Text
             Emp.FECALT_ = DPFecAlt.Value

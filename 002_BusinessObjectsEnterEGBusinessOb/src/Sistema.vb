@@ -127,6 +127,9 @@ Public Class Sistema
 #End Region
 
 
+    ' The incremental lookups call this from their own worker threads on one shared EN.db, so
+    ' the calls take turns.
+    <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)>
     Function GetIncrementalFind(ByVal Nombre As String, ByVal Tex As String, Optional ByVal Max As Integer = 10) As DataTable Implements IBusinessObjects.ISistema.GetIncrementalFind
         Dim sw As String = "select first " & Max.ToString
         Dim swadd As String = "select first " & Max.ToString
