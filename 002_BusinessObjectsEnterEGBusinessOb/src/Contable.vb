@@ -1182,6 +1182,8 @@ Public Class Contable
     Dim cantiReg As Integer
     Dim mConG As MOVCONTABLES
     Dim nAsiReg As Integer
+    ' The ARTSOBREFA counterpart is handled by a nested call inside this transaction.
+    Dim bTrans As Boolean = EN.db.HayTransaccionActiva
 
     movconG.ASIENT_ = nAsi
 
@@ -1191,7 +1193,7 @@ Public Class Contable
 
       ' One transaction covers every step. Each Err.Raise lands in the Catch, which rolls back
       ' and rethrows.
-      EN.db.InicioTransaccion()
+      If Not bTrans Then EN.db.InicioTransaccion()
 
 
       'Valido que no se modifique el asiento
@@ -1370,6 +1372,7 @@ Public Class Contable
         End If
         mConG = Nothing
       End If
+      EN.db.AddParameter("@1", movconG.ASIENT_)
       sqlG = "delete from detaplicaciones where origen=@1"
       If Not EN.db.Execute(sqlG) Then
         Err.Raise(1, "DLL", "No se pudo eliminar las Aplicaciones !")
@@ -1437,7 +1440,7 @@ Public Class Contable
       End If
 
       ' With ARTSOBREFA set, the voucher of comprobante MEMO1_ whose contra is this voucher is
-      ' deleted as well. The nested call itself calls InicioTransaccion and FinTransaccion.
+      ' deleted as well, by a nested call that runs inside this transaction.
       If EN.SetearParametro("ARTSOBREFA") Then
 
         EN.db.AddParameter("@1", EN.Parametro.MEMO1_)
@@ -1453,14 +1456,14 @@ Public Class Contable
       End If
 
       'fin transaccion
-      EN.db.FinTransaccion()
+      If Not bTrans Then EN.db.FinTransaccion()
 
       Eliminar = True
       dt = Nothing
       dtt = Nothing
 
     Catch exc As Exception
-      EN.db.RollbackTransaccion()
+      If Not bTrans Then EN.db.RollbackTransaccion()
       Eliminar = False
       Throw
     End Try
@@ -1489,12 +1492,14 @@ Public Class Contable
     Dim cantiReg As Integer
     Dim mConG As MOVCONTABLES
     Dim nAsiReg As Integer
+    ' The ARTSOBREFA counterpart is handled by a nested call inside this transaction.
+    Dim bTrans As Boolean = EN.db.HayTransaccionActiva
 
     movconG.ASIENT_ = nAsi
     Anular = False
 
     Try
-      EN.db.InicioTransaccion()
+      If Not bTrans Then EN.db.InicioTransaccion()
 
       'Valido que no se modifique el asiento
       If Not movconG.Validar Then
@@ -1658,6 +1663,7 @@ Public Class Contable
           End If
           mConG = Nothing
         End If
+        EN.db.AddParameter("@1", movconG.ASIENT_)
         sqlG = "delete from detaplicaciones where origen=@1"
         If Not EN.db.Execute(sqlG) Then
           Err.Raise(1, "DLL", "No se pudo eliminar las Aplicaciones !")
@@ -1718,7 +1724,7 @@ Public Class Contable
       End If
 
       'fin transaccion
-      EN.db.FinTransaccion()
+      If Not bTrans Then EN.db.FinTransaccion()
 
       Anular = True
       dt = Nothing
@@ -1726,7 +1732,7 @@ Public Class Contable
       compro = Nothing
 
     Catch exc As Exception
-      EN.db.RollbackTransaccion()
+      If Not bTrans Then EN.db.RollbackTransaccion()
       Anular = False
       Throw
     End Try

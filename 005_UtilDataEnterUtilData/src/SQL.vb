@@ -183,14 +183,16 @@ Public Class SQL
 
     Public Sub FinTransaccion()
         cmd.Transaction.Commit()
+        cmd.Transaction = Nothing
     End Sub
 
     Public Sub RollbackTransaccion()
         cmd.Transaction.Rollback()
+        cmd.Transaction = Nothing
     End Sub
 
     Public Function HayTransaccionActiva() As Boolean
-        ' Nothing in this class sets cmd.Transaction back to Nothing after commit or rollback.
+        ' Commit and rollback set cmd.Transaction back to Nothing.
         Return (Not cmd.Transaction Is Nothing)
     End Function
 
