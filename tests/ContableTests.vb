@@ -6,7 +6,7 @@
 Public Class ContableTests
 
     Private Shared Function Base(ByVal nombre As String) As Entorno
-        Return Conectar(CrearBase(nombre, "db/ejemplo.sql", "tests/contable.sql"))
+        Return Conectar(CrearBase(nombre, "db/ejemplo.sql", "tests/comprobantes.sql"))
     End Function
 
     <Fact>
@@ -97,5 +97,13 @@ Public Class ContableTests
         Dim dt As DataTable = New Contable(en).GetCAEPendientes()
         Assert.Equal(1, dt.Rows.Count)
         Assert.Equal(1, CInt(dt.Rows(0)("ASIENT")))
+    End Sub
+
+    <Fact>
+    Public Sub SetearParametro_carga_el_parametro_de_la_empresa()
+        Dim en As Entorno = Base("CTB_PARAMETRO")
+        Assert.True(en.SetearParametro("ARTSOBREFA"))
+        Assert.Equal("NCS", en.Parametro.MEMO1_)
+        Assert.False(en.SetearParametro("NOEXISTE"))
     End Sub
 End Class

@@ -106,9 +106,9 @@ Public Class Stock
         Dim idMov As Int64
         ' These read the generators before the transaction starts. The catch block compares
         ' against them to decide whether the numbers can be returned.
-        idMov = ENr.db.Gen_ID("GEN_NUM_MOV_ARTICULOS")
+        idMov = ENr.db.Gen_ID("GEN_NUM_MOV_ARTICULOS", 0)
         Dim idDetMov As Int64
-        idDetMov = ENr.db.Gen_ID("GEN_NUM_DET_MOV_ARTICULOS")
+        idDetMov = ENr.db.Gen_ID("GEN_NUM_DET_MOV_ARTICULOS", 0)
         Dim nregs As Integer
         nregs = 0
         Try
@@ -296,8 +296,8 @@ Public Class Stock
             ' in the meantime. The header takes one number and the items take nregs. For
             ' example, with idDetMov = 100 and 3 items, the generator reads 103, and since 100
             ' = 103 - 3 it is decreased by 3.
-            If idMov = ENr.db.Gen_ID("GEN_NUM_MOV_ARTICULOS") - 1 Then ENr.db.Gen_ID("GEN_NUM_MOV_ARTICULOS", -1)
-            If idDetMov = ENr.db.Gen_ID("GEN_NUM_DET_MOV_ARTICULOS") - nregs Then ENr.db.Gen_ID("GEN_NUM_DET_MOV_ARTICULOS", -1 * nregs)
+            If idMov = ENr.db.Gen_ID("GEN_NUM_MOV_ARTICULOS", 0) - 1 Then ENr.db.Gen_ID("GEN_NUM_MOV_ARTICULOS", -1)
+            If idDetMov = ENr.db.Gen_ID("GEN_NUM_DET_MOV_ARTICULOS", 0) - nregs Then ENr.db.Gen_ID("GEN_NUM_DET_MOV_ARTICULOS", -1 * nregs)
             Throw
         End Try
     End Function
