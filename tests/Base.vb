@@ -44,4 +44,22 @@ Public Module Base
         en.Conectar()
         Return en
     End Function
+
+    Public Function PuertoLibre() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        PuertoLibre = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    ''' <summary>Arranca un programa y espera su primera linea de salida.</summary>
+    Public Function Arrancar(ByVal programa As String, ByVal args As String, ByVal carpeta As String) As Process
+        Dim psi As New ProcessStartInfo(programa, args)
+        psi.WorkingDirectory = carpeta
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Dim p As Process = Process.Start(psi)
+        If p.StandardOutput.ReadLine() Is Nothing Then Throw New Exception(programa & " " & args & " no arranco.")
+        Return p
+    End Function
 End Module

@@ -1,5 +1,3 @@
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Runtime.Remoting
 Imports IBusinessObjects
 Imports Comunes
@@ -23,10 +21,7 @@ Public Class ServidorFixture
         Next
         en.DesConectar()
 
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim puerto As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim puerto As Integer = PuertoLibre()
         Url = "tcp://127.0.0.1:" & puerto & "/"
 
         Dim carpeta As String = Path.Combine(Path.GetTempPath(), "egserver" & Guid.NewGuid.ToString)
@@ -37,13 +32,7 @@ Public Class ServidorFixture
         File.WriteAllText(Path.Combine(carpeta, "EGServer.exe.config"), "<configuration><appSettings><add key=""Puerto"" value=""" & puerto & """ /></appSettings></configuration>")
         File.WriteAllLines(Path.Combine(carpeta, "Bases.ini"), {"[REMOTO]", "Server=localhost", "Base=" & ruta, "User=EGSERVER", "[ROTA]", "Server=localhost", "Base=" & CarpetaBases & "NO_EXISTE.FDB", "User=EGSERVER"})
 
-        Dim psi As New ProcessStartInfo("mono", "EGServer.exe")
-        psi.WorkingDirectory = carpeta
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        proceso = Process.Start(psi)
-        Dim linea As String = proceso.StandardOutput.ReadLine()
-        If linea Is Nothing OrElse Not linea.Contains(":" & puerto & "/BusinessMaker") Then Throw New Exception("EGServer no arranco: " & linea)
+        proceso = Arrancar("mono", "EGServer.exe", carpeta)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,8 +1,8 @@
-/* Datos de prueba de Contable, Stock y NoContable, sobre db/ejemplo.sql: una factura (asiento 1)
-   con un numero de serie, un recibo (asiento 2, DETALL 4) que la aplica y cobra con un cheque de
-   terceros y un cupon, el contracomprobante de sobrefacturacion (asiento 3) de la factura, un
-   movimiento de stock (1) y un pedido no contable (1), cada uno con su serial, y el catalogo
-   (precios, grupos) modificado el 01/12/2026. */
+/* Datos de prueba de Contable, Stock, NoContable y Servicios, sobre db/ejemplo.sql: una factura
+   (asiento 1, de hoy y pendiente de CAE) con un numero de serie, un recibo (asiento 2, DETALL 4)
+   que la aplica y cobra con un cheque de terceros y un cupon, el contracomprobante de
+   sobrefacturacion (asiento 3) de la factura, un movimiento de stock (1) y un pedido no contable
+   (1), cada uno con su serial, y el catalogo (precios, grupos) modificado el 01/12/2026. */
 INSERT INTO USUARIOS (NUMERO, LOGIN, NOMBRE, CLAVE, AREA, UNINEG, DEPOSI) VALUES (1, 'ADMIN', 'ADMINISTRADOR', 'x', 1, 1, 1);
 INSERT INTO LISTAPRECIOS (NUMERO, DESCRI, CATEGO, FACTOR) VALUES (1, 'LISTA GENERAL', 1, 1);
 INSERT INTO CENTROS_COSTO (NUMERO, NOMBRE, UNINEG) VALUES (1, 'GENERAL', 1);
@@ -29,7 +29,7 @@ INSERT INTO PARAMETROS (EMPRES, CODIGO, DESCRI, MEMO1) VALUES (1, 'ARTSOBREFA', 
 INSERT INTO ASIENTOS (NUMERO, FECHA, CONCEP, ASIDEP, RESPON) VALUES (1, '2026-12-01', 'FACTURA 0001-00000001', 1, 1);
 INSERT INTO DETASIENTOS (NUMERO, REGLON, CUENTA, TIPO, MONTO, CENCOS) VALUES (1, 1, '110102010001', 'D', 121, 1);
 INSERT INTO DETASIENTOS (NUMERO, REGLON, CUENTA, TIPO, MONTO, CENCOS) VALUES (1, 2, '410101010001', 'H', 121, 1);
-INSERT INTO MOVCONTABLES (ASIENT, UNINEG, FECHA, COMPRO, NROCOM, CTACTE, FORPAG, NETO1, IVA1, ALICU1, TOTAL, NUMTIT, MONEDA, LISPRE, NROCAE) VALUES (1, 1, '2026-12-01', 'FAC', '0001-00000001', 1, 1, 100, 21, 21, 121, 1, 1, 1, 'Pendiente');
+INSERT INTO MOVCONTABLES (ASIENT, UNINEG, FECHA, FECVEN, COMPRO, NROCOM, CTACTE, CUIT, FORPAG, NETO1, IVA1, ALICU1, TOTAL, NUMTIT, MONEDA, LISPRE, NROCAE) VALUES (1, 1, CURRENT_DATE, CURRENT_DATE + 30, 'FAC', '000100000001A', 1, '20-12345678-6', 1, 100, 21, 21, 121, 1, 1, 1, 'Pendiente');
 INSERT INTO DETMOVCONTABLES (ASIENT, REGLON, CANTID, CODART, DESCRI, PREUNI, CTRASI) VALUES (1, 1, 1, 'A1', 'ARTICULO UNO', 100, 1);
 INSERT INTO SERIALES (NUMINT, SERIAL, CODART) VALUES (1, 'SN-1', 'A1');
 INSERT INTO MOVSERIALESCONTABLES (ASIENT, REGLON, NROSER) VALUES (1, 1, 1);
