@@ -45,6 +45,11 @@ Public Module Base
         Return en
     End Function
 
+    ''' <summary>Un Entorno sobre una base nueva con los datos de ejemplo y los de tests/comprobantes.sql.</summary>
+    Public Function ConComprobantes(ByVal nombre As String) As Entorno
+        Return Conectar(CrearBase(nombre, "db/ejemplo.sql", "tests/comprobantes.sql"))
+    End Function
+
     Public Function PuertoLibre() As Integer
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()

@@ -5,13 +5,9 @@
 ''' </summary>
 Public Class ContableTests
 
-    Private Shared Function Base(ByVal nombre As String) As Entorno
-        Return Conectar(CrearBase(nombre, "db/ejemplo.sql", "tests/comprobantes.sql"))
-    End Function
-
     <Fact>
     Public Sub GetMovContable_y_SaveMovContables_copian_el_comprobante_a_otra_base()
-        Dim en As Entorno = Base("CTB_ORIGEN")
+        Dim en As Entorno = ConComprobantes("CTB_ORIGEN")
         Dim destino As Entorno = Conectar(CrearBase("CTB_DESTINO", "db/ejemplo.sql"))
         Dim ds As DataSet = Nothing
         Dim ctb As New Contable(en)
@@ -37,7 +33,7 @@ Public Class ContableTests
 
     <Fact>
     Public Sub SaveMovContables_que_falla_a_mitad_no_deja_nada()
-        Dim en As Entorno = Base("CTB_ORIGEN2")
+        Dim en As Entorno = ConComprobantes("CTB_ORIGEN2")
         Dim destino As Entorno = Conectar(CrearBase("CTB_DESTINO2", "db/ejemplo.sql"))
         destino.Query("drop table detmovcontables")
         Dim ds As DataSet = Nothing
@@ -51,7 +47,7 @@ Public Class ContableTests
 
     <Fact>
     Public Sub Eliminar_un_recibo_quita_cheques_cupones_y_aplicaciones()
-        Dim en As Entorno = Base("CTB_ELIMINAR")
+        Dim en As Entorno = ConComprobantes("CTB_ELIMINAR")
         Assert.True(New Contable(en).Eliminar(2))
         For Each t As String In {"cheques3", "movcheques3", "cupones", "movcupones", "detaplicaciones"}
             Assert.Equal(0, en.GetNumber("select count(*) from " & t))
@@ -64,7 +60,7 @@ Public Class ContableTests
 
     <Fact>
     Public Sub Eliminar_una_factura_borra_su_contracomprobante_y_libera_el_serial()
-        Dim en As Entorno = Base("CTB_SOBREFA")
+        Dim en As Entorno = ConComprobantes("CTB_SOBREFA")
         Assert.True(New Contable(en).Eliminar(1))
         Assert.Equal(0, en.GetNumber("select count(*) from movcontables where asient in (1, 3)"))
         Assert.Equal(0, en.GetNumber("select count(*) from movserialescontables"))
@@ -74,7 +70,7 @@ Public Class ContableTests
 
     <Fact>
     Public Sub Eliminar_un_comprobante_que_no_existe_lanza_CANCELAR()
-        Dim en As Entorno = Base("CTB_NOEXISTE")
+        Dim en As Entorno = ConComprobantes("CTB_NOEXISTE")
         Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() Call New Contable(en).Eliminar(99))
         Assert.Equal("CANCELAR", ex.Source)
         Assert.Equal(3, en.GetNumber("select count(*) from movcontables"))
@@ -82,7 +78,7 @@ Public Class ContableTests
 
     <Fact>
     Public Sub Anular_un_recibo_lo_marca_y_quita_cheques_y_aplicaciones()
-        Dim en As Entorno = Base("CTB_ANULAR")
+        Dim en As Entorno = ConComprobantes("CTB_ANULAR")
         Assert.True(New Contable(en).Anular(2, New Date(2026, 12, 10)))
         Assert.Equal(New Date(2026, 12, 10), en.Query("select fecanu from movcontables where asient = 2").Rows(0)(0))
         For Each t As String In {"cheques3", "movcheques3", "cupones", "movcupones", "detaplicaciones"}
@@ -93,7 +89,7 @@ Public Class ContableTests
 
     <Fact>
     Public Sub GetCAEPendientes_lista_los_comprobantes_pendientes_no_anulados()
-        Dim en As Entorno = Base("CTB_CAE")
+        Dim en As Entorno = ConComprobantes("CTB_CAE")
         Dim dt As DataTable = New Contable(en).GetCAEPendientes()
         Assert.Equal(1, dt.Rows.Count)
         Assert.Equal(1, CInt(dt.Rows(0)("ASIENT")))
@@ -101,7 +97,7 @@ Public Class ContableTests
 
     <Fact>
     Public Sub SetearParametro_carga_el_parametro_de_la_empresa()
-        Dim en As Entorno = Base("CTB_PARAMETRO")
+        Dim en As Entorno = ConComprobantes("CTB_PARAMETRO")
         Assert.True(en.SetearParametro("ARTSOBREFA"))
         Assert.Equal("NCS", en.Parametro.MEMO1_)
         Assert.False(en.SetearParametro("NOEXISTE"))

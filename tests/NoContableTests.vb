@@ -4,13 +4,9 @@
 ''' </summary>
 Public Class NoContableTests
 
-    Private Shared Function Base(ByVal nombre As String) As Entorno
-        Return Conectar(CrearBase(nombre, "db/ejemplo.sql", "tests/comprobantes.sql"))
-    End Function
-
     <Fact>
     Public Sub GetMovNoContable_SaveMovNoContables_y_ModificoTran()
-        Dim en As Entorno = Base("NOC_ORIGEN")
+        Dim en As Entorno = ConComprobantes("NOC_ORIGEN")
         Dim destino As Entorno = Conectar(CrearBase("NOC_DESTINO", "db/ejemplo.sql"))
         Dim ds As DataSet = Nothing
         Call New NoContable(en).GetMovNoContable(1, ds)
@@ -33,7 +29,7 @@ Public Class NoContableTests
 
     <Fact>
     Public Sub Elimino_borra_o_solo_anula()
-        Dim en As Entorno = Base("NOC_ELIMINO")
+        Dim en As Entorno = ConComprobantes("NOC_ELIMINO")
         Dim noc As New NoContable(en)
         Assert.True(noc.Elimino(1, New Date(2026, 12, 10), True, True))
         Assert.Equal(New Date(2026, 12, 10), en.Query("select fecanu from movnocontables where numint = 1").Rows(0)(0))

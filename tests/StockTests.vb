@@ -6,7 +6,7 @@ Public Class StockTests
 
     <Fact>
     Public Sub GetMovStock_y_SaveMovStock_copian_el_movimiento_con_su_serial()
-        Dim en As Entorno = Conectar(CrearBase("STK_ORIGEN", "db/ejemplo.sql", "tests/comprobantes.sql"))
+        Dim en As Entorno = ConComprobantes("STK_ORIGEN")
         Dim destino As Entorno = Conectar(CrearBase("STK_DESTINO", "db/ejemplo.sql"))
         Dim ds As DataSet = Nothing
         Call New Stock(en).GetMovStock(1, ds)
@@ -21,7 +21,7 @@ Public Class StockTests
 
     <Fact>
     Public Sub Elimino_borra_el_movimiento_y_sus_seriales_o_lanza_CANCELAR()
-        Dim en As Entorno = Conectar(CrearBase("STK_ELIMINO", "db/ejemplo.sql", "tests/comprobantes.sql"))
+        Dim en As Entorno = ConComprobantes("STK_ELIMINO")
         Dim stk As New Stock(en)
         Assert.True(stk.Elimino(1))
         Assert.Equal(0, en.GetNumber("select count(*) from mov_articulos"))
@@ -32,7 +32,7 @@ Public Class StockTests
 
     <Fact>
     Public Sub El_catalogo_modificado_pasa_de_la_central_a_la_sucursal()
-        Dim central As Entorno = Conectar(CrearBase("STK_CENTRAL", "db/ejemplo.sql", "tests/comprobantes.sql"))
+        Dim central As Entorno = ConComprobantes("STK_CENTRAL")
         Dim sucursal As Entorno = Conectar(CrearBase("STK_SUCURSAL", "db/ejemplo.sql"))
         Dim stk As New Stock(sucursal)
         Dim desde As New Date(2026, 11, 30)
