@@ -487,7 +487,7 @@ Public Class frmMainAsistente
             Emp.DENOMI_ = txtDenomi.Text
             Emp.DOMICI_ = txtDomici.Text
             Emp.BARRIO_ = txtBarrio.Text
-            Emp.LOCALI_ = CInt(CodigoBuscado(BILocali))
+            Emp.LOCALI_ = CodigoBuscado(BILocali)
             Emp.CODPOS_ = txtCodPos.Text
             Emp.TELEFO_ = txtTelefo.Text
             Emp.FAX_ = txtFax.Text
