@@ -175,12 +175,14 @@ Public Class AsistenteTests
         Assert.Equal("EMPRESA DE EJEMPLO", emp.NOMBRE_)
         emp.BARRIO_ = "GUEMES"
         emp.LOCALI_ = 2
+        emp.MAIL_ = "info@ejemplo.com.ar"
         Assert.True(emp.Modificar())
         Dim otra As New EMPRESAS(Conectar(en.Base))
         otra.NUMERO_ = 1
         Assert.True(otra.Validar())
         Assert.Equal("GUEMES", otra.BARRIO_)
         Assert.Equal(2, otra.LOCALI_)
+        Assert.Equal("info@ejemplo.com.ar", otra.MAIL_)
         Assert.Equal("30-71234567-9", otra.CUIT_)
     End Sub
 

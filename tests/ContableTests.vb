@@ -49,7 +49,7 @@ Public Class ContableTests
     Public Sub Eliminar_un_recibo_quita_cheques_cupones_y_aplicaciones()
         Dim en As Entorno = ConComprobantes("CTB_ELIMINAR")
         Assert.True(New Contable(en).Eliminar(2))
-        For Each t As String In {"cheques3", "movcheques3", "cupones", "movcupones", "detaplicaciones"}
+        For Each t As String In {"cheques3", "movcheques3", "cupones", "movcupones", "detaplicaciones", "asixcaja"}
             Assert.Equal(0, en.GetNumber("select count(*) from " & t))
         Next
         Assert.Equal(0, en.GetNumber("select count(*) from asientos where numero = 2"))

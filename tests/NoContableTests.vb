@@ -36,6 +36,7 @@ Public Class NoContableTests
         Assert.Equal(0, en.GetNumber("select count(*) from movserialesnocon"))
         Assert.True(noc.Elimino(1))
         Assert.Equal(0, en.GetNumber("select count(*) from movnocontables"))
+        Assert.Equal(0, en.GetNumber("select count(*) from detmovnoconart"))
         Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() noc.Elimino(1))
         Assert.Equal("CANCELAR", ex.Source)
     End Sub

@@ -25,6 +25,7 @@ Public Class StockTests
         Dim stk As New Stock(en)
         Assert.True(stk.Elimino(1))
         Assert.Equal(0, en.GetNumber("select count(*) from mov_articulos"))
+        Assert.Equal(0, en.GetNumber("select count(*) from det_mov_articulos"))
         Assert.Equal(0, en.GetNumber("select count(*) from movserialesart"))
         Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() stk.Elimino(1))
         Assert.Equal("CANCELAR", ex.Source)

@@ -286,16 +286,18 @@ Public Class frmMainAsistente
             ' after import, but dtImp keeps the rows.
             Using Par As New Microsoft.VisualBasic.FileIO.TextFieldParser(Fle, System.Text.Encoding.Default)
                 dtImp = Ctb.ImportPlan(Par, txtDelimiter.Text)
+                ' The check box cell of Mono ticks only a Boolean, so the Ok column shows OK, computed from ESTAOK.
+                dtImp.Columns.Add("OK", GetType(Boolean), "ESTAOK = 1")
                 DG1.DataSource = dtImp
             End Using
             Dim col2 As New DataGridViewCheckBoxColumn
             With col2
                 .HeaderText = "Ok"
                 .Name = "ESTAOK"
-                .DataPropertyName = "ESTAOK"
+                .DataPropertyName = "OK"
                 .FlatStyle = FlatStyle.Standard
             End With
-            ' Replaces the bound ESTAOK column with a checkbox column on the same field, placed
+            ' Replaces the bound ESTAOK column with a checkbox column on OK, placed
             ' last. Remove throws if the imported table has no ESTAOK column.
             DG1.Columns.Remove("ESTAOK")
             DG1.Columns.Insert(DG1.Columns.Count, col2)
@@ -427,6 +429,7 @@ Public Class frmMainAsistente
             txtTelefo.Text = Emp.TELEFO_
             txtFax.Text = Emp.FAX_
             txtWeb.Text = Emp.WWW_
+            txtMail.Text = Emp.MAIL_
             txtRepres.Text = Emp.REPRES_
             BIIdenti.Text = Emp.IDENTI_.ToString
             txtCUIT.Text = Emp.CUIT_
@@ -492,6 +495,7 @@ Public Class frmMainAsistente
             Emp.TELEFO_ = txtTelefo.Text
             Emp.FAX_ = txtFax.Text
             Emp.WWW_ = txtWeb.Text
+            Emp.MAIL_ = txtMail.Text
             Emp.REPRES_ = txtRepres.Text
             Emp.IDENTI_ = CShort(CodigoBuscado(BIIdenti))
             Emp.CUIT_ = txtCUIT.Text
