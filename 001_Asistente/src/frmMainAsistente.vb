@@ -130,7 +130,7 @@ Public Class frmMainAsistente
                 If EN.Backup(txtServer.Text, txtDataBase.Text, "SYSDBA", "<db-password>", txtBakSer.Text, txtBakBas.Text, "SYSDBA", "<db-password>", optNueva.Checked, colalm, txtPath.Text, txtBakNom.Text) Then
                     MsgBox("Backup terminado con éxito !", MsgBoxStyle.Information)
                     If optNueva.Checked Then
-                        CargoBases() 'Recargo la base para mostrar la nueva.
+                        Me.Invoke(New MethodInvoker(AddressOf CargoBases)) 'Recargo la base para mostrar la nueva.
                     End If
                 Else
                     MsgBox("No se terminó de realizar el backup !", MsgBoxStyle.Critical)
