@@ -42,7 +42,7 @@ End Sub
 Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 ' Carga las variables de la fila pasada en r. Si se omite, trabaja sobre la fila 0
 Try
-' Errors are swallowed, and after a failed read the later fields keep their
+' Errors are passed on to the caller, and after a failed read the later fields keep their
 ' previous values.
 If r Is Nothing Then r = Rows(0)
 CODIGO_ = NNString(r("CODIGO"))
@@ -55,6 +55,7 @@ OCULTA_ = NNInt16(r("OCULTA"))
 EDICIO_ = NNString(r("EDICIO"))
 
 Catch e As Exception
+Throw
 End Try
 
 End Sub
