@@ -72,8 +72,8 @@ Public Class CUEBANCOS
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
-            ' On an empty table, Rows(0) throws and the Catch below swallows it, so every field
-            ' keeps its previous value. A failure partway through leaves the earlier fields
+            ' On an empty table, Rows(0) throws and the Catch below passes the exception on to the
+            ' caller. A failure partway through leaves the earlier fields
             ' updated and the later ones unchanged.
             If r Is Nothing Then r = Me.Rows(0)
             NUMERO_ = NNInt16(r.Item("NUMERO"))
@@ -92,6 +92,7 @@ Public Class CUEBANCOS
             TRANDE_ = NNInt16(r.Item("TRANDE"))
             TRANID_ = NNInt32(r.Item("TRANID"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
