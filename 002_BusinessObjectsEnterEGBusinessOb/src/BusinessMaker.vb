@@ -18,6 +18,8 @@ Public Class BusinessMaker
     ''' </summary>
     Private Entornos_() As Entorno
     Private EntornosCount_ As Integer
+    Private ReadOnly EntornosLock As New Object
+    Private Shared ReadOnly LogLock As New Object
 
     Private Sistemas_() As Sistema
     Private SistemasCount_ As Integer
@@ -105,9 +107,11 @@ Public Class BusinessMaker
             RemotingServices.Marshal(RemoteObject, Name)
             ' Grows by one slot per session: the third session makes bounds 0..2 and the count
             ' 3.
-            ReDim Preserve Entornos_(EntornosCount_)
-            Entornos_(EntornosCount_) = E
-            EntornosCount_ = EntornosCount_ + 1
+            SyncLock EntornosLock
+                ReDim Preserve Entornos_(EntornosCount_)
+                Entornos_(EntornosCount_) = E
+                EntornosCount_ = EntornosCount_ + 1
+            End SyncLock
         Else
             Name = ""
             E = Nothing
@@ -145,9 +149,13 @@ Public Class BusinessMaker
             Next
         End If
 
-        File.AppendAllText(ArchLog, Now.ToString & "-Intento loguear: " & vbCrLf & "Server: " & E.Server & vbCrLf & "Base: " & E.Base & vbCrLf & "User: " & E.User & vbCrLf & "Login: " & E.Usuario.LOGIN_)
+        SyncLock LogLock
+            File.AppendAllText(ArchLog, Now.ToString & "-Intento loguear: " & vbCrLf & "Server: " & E.Server & vbCrLf & "Base: " & E.Base & vbCrLf & "User: " & E.User & vbCrLf & "Login: " & E.Usuario.LOGIN_)
+        End SyncLock
         E.LogIn(E.Usuario.LOGIN_, E.Usuario.CLAVE_)
-        File.AppendAllText(ArchLog, Now.ToString & "-Logueado con exito: " & vbCrLf & "Server: " & E.Server & vbCrLf & "Base: " & E.Base & vbCrLf & "User: " & E.User & vbCrLf & "Login: " & E.Usuario.LOGIN_)
+        SyncLock LogLock
+            File.AppendAllText(ArchLog, Now.ToString & "-Logueado con exito: " & vbCrLf & "Server: " & E.Server & vbCrLf & "Base: " & E.Base & vbCrLf & "User: " & E.User & vbCrLf & "Login: " & E.Usuario.LOGIN_)
+        End SyncLock
 
         E.ArchLog = ArchLog
         E.ArchINI = ArchINI
