@@ -59,8 +59,8 @@ Public Class HORAS
 
   Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
     Try
-      ' The Try covers every column, so a failure at any column stops reading there and leaves the
-      ' later fields as they were.
+      ' The Try covers every column, so a failure at any column stops reading there, leaves the
+      ' later fields as they were and passes the error on.
       If r Is Nothing Then r = Rows(0)
       NUMERO_ = NNInt32(r("NUMERO"))
       PROFES_ = NNInt16(r("PROFES"))
@@ -77,6 +77,7 @@ Public Class HORAS
       ESTADO_ = NNString(r("ESTADO"))
       OBSERV_ = NNString(r("OBSERV"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 
