@@ -45,7 +45,7 @@ Public Class CUPONES
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
-            ' An empty table makes Rows(0) throw and the catch leaves the fields as they were. An
+            ' An empty table makes Rows(0) throw and the catch passes the exception on. An
             ' exception partway leaves earlier fields updated and later ones stale.
             If r Is Nothing Then r = Rows(0)
 
@@ -61,6 +61,7 @@ Public Class CUPONES
             TRANID_ = NNInt32(r("TRANID"))
 
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
