@@ -46,8 +46,8 @@ Public Class CHEQUES3
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
-            ' Failures are swallowed, so a missing row or a bad value leaves the later fields as
-            ' they were.
+            ' Failures are passed on to the caller; a missing row or a bad value leaves the later
+            ' fields as they were.
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r("NUMINT"))
             BANCO_ = NNInt16(r("BANCO"))
@@ -63,6 +63,7 @@ Public Class CHEQUES3
             TRANDE_ = NNInt16(r("TRANDE"))
             TRANID_ = NNInt32(r("TRANID"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
