@@ -140,8 +140,8 @@ Public Class CUENTAS
 
     ''' <summary>
     ''' When r is omitted, row 0 is used, and because r is ByRef the caller's variable is left
-    ''' pointing at that row. If the table is empty, Rows(0) throws, the Catch below swallows it,
-    ''' and no field is changed.
+    ''' pointing at that row. If the table is empty, Rows(0) throws, the Catch below passes it on
+    ''' to the caller, and no field is changed.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -150,7 +150,7 @@ Public Class CUENTAS
             End If
             ' Fields are assigned one at a time. An exception part way through, such as a missing
             ' column name, leaves the earlier fields already overwritten and the rest unchanged,
-            ' and the caller is not told.
+            ' and the exception is passed on to the caller.
             Me.NUMINT_ = FuncionesComunes.NNInt32(r("NUMINT"))
             Me.TIPO_ = FuncionesComunes.NNInt16(r("TIPO"))
             Me.NUMERO_ = FuncionesComunes.NNInt32(r("NUMERO"))
@@ -205,6 +205,7 @@ Public Class CUENTAS
             Me.BOOLE2_ = FuncionesComunes.NNInt16(r("BOOLE2"))
             Me.MONEDA_ = FuncionesComunes.NNInt16(r("MONEDA"))
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
