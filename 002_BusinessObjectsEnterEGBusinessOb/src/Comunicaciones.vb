@@ -37,9 +37,9 @@ Public Class COMPOSICION_ART
     ''' ByRef the caller's variable then points at that row.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
-        ' Any failure is swallowed. On an empty table, Rows.Item(0) throws and every field
+        ' Any failure is passed on to the caller. On an empty table, Rows.Item(0) throws and every field
         ' keeps its old value. A failure partway through leaves the earlier fields updated and
-        ' the later ones stale, with nothing reported.
+        ' the later ones stale, and the error is rethrown.
         Try
             If r Is Nothing Then
                 r = Rows.Item(0)
@@ -50,6 +50,7 @@ Public Class COMPOSICION_ART
             CANTID_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNDecimal(r("CANTID"))
             OPCION_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt16(r("OPCION"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -186,7 +187,7 @@ Public Class COMPROBANTES
     End Sub
 
     ''' <summary>
-    ''' Same pattern as the other tables. With no row it reads row 0, and errors are swallowed,
+    ''' Same pattern as the other tables. With no row it reads row 0, and errors are rethrown,
     ''' leaving the fields partly or wholly unchanged.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
@@ -228,6 +229,7 @@ Public Class COMPROBANTES
             AFEREA_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt16(r("AFEREA"))
             SIGREA_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r("SIGREA"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -420,6 +422,7 @@ Public Class COMPROXTAL
             TALONA_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt16(r("TALONA"))
             LETRA_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r("LETRA"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -510,7 +513,7 @@ Public Class COMUNICACIONES
     End Sub
 
     ''' <summary>
-    ''' As elsewhere, row 0 is used when none is given. If a helper throws, no error reaches the
+    ''' As elsewhere, row 0 is used when none is given. If a helper throws, the error reaches the
     ''' caller.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
@@ -534,6 +537,7 @@ Public Class COMUNICACIONES
             FECLEI_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNDateTime(r("FECLEI"))
             HORLEI_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNDateTime(r("HORLEI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
