@@ -35,7 +35,7 @@ Public Class DETAPLICACIONES
          DESTIN_ = NNInt32(R.Item("DESTIN"))
          MONTO_ = NNDecimal(R.Item("MONTO"))
       Catch ex As Exception
-
+         Throw
       End Try
    End Sub 'Set property
 
