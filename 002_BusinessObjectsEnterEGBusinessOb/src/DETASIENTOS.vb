@@ -41,7 +41,7 @@ Public Class DETASIENTOS
    Public Overrides Sub SetProperty(Optional ByRef R As DataRow = Nothing)
       Try
          ' R is ByRef, so a variable holding Nothing comes back pointing at Rows(0). On an empty
-         ' table this line fails before any field changes, and the error is dropped.
+         ' table this line fails before any field changes, and the error goes to the caller.
          If R Is Nothing Then R = Rows(0)
          NUMERO_ = NNInt32(R.Item("NUMERO"))
          REGLON_ = NNInt16(R.Item("REGLON"))
@@ -52,7 +52,7 @@ Public Class DETASIENTOS
          CENCOS_ = NNInt16(R.Item("CENCOS"))
          TASA_ = NNDecimal(R.Item("TASA"))
       Catch ex As Exception
-
+         Throw
       End Try
    End Sub 'Set property
 
