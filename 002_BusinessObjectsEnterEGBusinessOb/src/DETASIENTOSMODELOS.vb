@@ -39,7 +39,7 @@ Public Class DETASIENTOSMODELOS
    Public Overrides Sub SetProperty(Optional ByRef R As DataRow = Nothing)
       Try
          ' With no row given, the first row is read. If the table is empty, nothing is assigned
-         ' and no error reaches the caller.
+         ' and the error reaches the caller.
          If R Is Nothing Then R = Rows(0)
          NUMERO_ = NNInt32(R.Item("NUMERO"))
          REGLON_ = NNInt16(R.Item("REGLON"))
@@ -49,6 +49,7 @@ Public Class DETASIENTOSMODELOS
          OBSERV_ = NNString(R.Item("OBSERV"))
          CENCOS_ = NNInt16(R.Item("CENCOS"))
       Catch ex As Exception
+         Throw
 
       End Try
    End Sub 'Set property
