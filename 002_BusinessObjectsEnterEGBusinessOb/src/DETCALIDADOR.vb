@@ -40,7 +40,7 @@ Public Class DETCALIDADOR
          CHEKEA_ = NNInt16(R.Item("CHEKEA"))
          DESCRI_ = NNString(R.Item("DESCRI"))
       Catch ex As Exception
-
+         Throw
       End Try
    End Sub 'Set property
 
