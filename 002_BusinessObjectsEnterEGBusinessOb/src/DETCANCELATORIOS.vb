@@ -31,6 +31,7 @@ Public Class DETCANCELATORIOS
          ORIGEN_ = NNInt32(R.Item("ORIGEN"))
          DESTIN_ = NNInt32(R.Item("DESTIN"))
       Catch ex As Exception
+         Throw
 
       End Try
    End Sub 'Set property
