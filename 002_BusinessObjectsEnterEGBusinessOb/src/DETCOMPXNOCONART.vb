@@ -46,7 +46,7 @@ Public Class DETCOMPXNOCONART
 
    ''' <summary>
    ''' Fields are read in column order. If a read fails midway, the fields before it keep their new
-   ''' values, the later ones keep their old values, and no error reaches the caller.
+   ''' values, the later ones keep their old values, and the error reaches the caller.
    ''' </summary>
    Public Overrides Sub SetProperty(Optional ByRef R As DataRow = Nothing)
       Try
@@ -63,7 +63,7 @@ Public Class DETCOMPXNOCONART
          CONOPC_ = NNInt16(R.Item("CONOPC"))
          CANUNI_ = NNDecimal(R.Item("CANUNI"))
       Catch ex As Exception
-
+         Throw
       End Try
    End Sub 'Set property
 
