@@ -77,14 +77,14 @@ Public Class EMPRESAS
     End Sub
 
     ''' <summary>
-    ''' Fields are filled in column order. An exception stops the method partway and is swallowed,
-    ''' so earlier fields are updated while later ones keep their old values.
+    ''' Fields are filled in column order. An exception stops the method partway and is passed to
+    ''' the caller, so earlier fields are updated while later ones keep their old values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             If r Is Nothing Then
-                ' Passing Nothing reads row 0 and returns it through ByRef. An empty table ends
-                ' the method silently.
+                ' Passing Nothing reads row 0 and returns it through ByRef. An empty table raises
+                ' an exception to the caller.
                 r = Rows.Item(0)
             End If
 
@@ -115,7 +115,7 @@ Public Class EMPRESAS
             HABILI_ = NNInt16(r("HABILI"))
             CAUSA_ = NNString(r("CAUSA"))
         Catch exSet As Exception
-
+            Throw
         End Try
 
 
