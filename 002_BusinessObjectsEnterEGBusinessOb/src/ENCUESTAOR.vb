@@ -22,8 +22,8 @@ Public Class ENCUESTAOR
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             If r Is Nothing Then
-                ' The row is assigned back through ByRef. With no rows this throws, and the empty
-                ' Catch hides it.
+                ' The row is assigned back through ByRef. With no rows this throws, and the
+                ' Catch passes it on to the caller.
                 r = Rows.Item(0)
             End If
 
@@ -31,7 +31,7 @@ Public Class ENCUESTAOR
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 
