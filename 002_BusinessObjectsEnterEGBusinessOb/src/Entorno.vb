@@ -58,7 +58,7 @@ Public Class Entorno
         Try
             db.CerrarConexion()
             Logueado = False
-            LogOut = False
+            LogOut = True
         Catch
         End Try
     End Function
@@ -317,6 +317,8 @@ Public Class Entorno
 
                 Return True
             Catch ex As Exception
+                If drCheck IsNot Nothing Then drCheck.Close()
+                db.CerrarConexion()
                 RaiseEvent EstructuraOutput("Error: " & ex.Message)
                 Return False
             End Try
@@ -363,6 +365,8 @@ Public Class Entorno
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            db.CerrarConexion()
         End Try
     End Function
 
