@@ -83,6 +83,7 @@ Public Class TARJETAS
             FECPAG_ = NNInt16(r.Item("FECPAG"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
