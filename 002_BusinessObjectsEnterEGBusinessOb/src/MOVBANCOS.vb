@@ -48,7 +48,7 @@ Public Class MOVBANCOS
     End Sub
     '
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors are swallowed; fields read before the failing line are updated and the rest keep
+        ' Errors reach the caller; fields read before the failing line are updated and the rest keep
         ' their earlier values.
         Try
             If r Is Nothing Then
@@ -69,7 +69,7 @@ Public Class MOVBANCOS
             EXTCON_ = NNString(r("EXTCON"))
             ALICUO_ = NNDecimal(r("ALICUO"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
