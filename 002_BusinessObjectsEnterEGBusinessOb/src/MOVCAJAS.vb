@@ -33,7 +33,7 @@ Public Class MOVCAJAS
     End Sub
     '
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors are swallowed; fields from the failing line on keep their earlier values.
+        ' Errors go back to the caller; fields from the failing line on keep their earlier values.
         Try
             If r Is Nothing Then
                 r = Rows(0)
@@ -46,7 +46,7 @@ Public Class MOVCAJAS
             HORAPE_ = NNDateTime(r("HORAPE"))
             HORCIE_ = NNDateTime(r("HORCIE"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     '
