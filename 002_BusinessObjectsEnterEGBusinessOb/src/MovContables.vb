@@ -159,12 +159,12 @@ Public Class MOVCONTABLES
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
         Try
             ' r is ByRef, so a caller passing a variable that holds Nothing gets that variable
-            ' set to Rows(0). On an empty table Rows(0) throws, the exception is caught below,
-            ' and every field keeps its previous value.
+            ' set to Rows(0). On an empty table Rows(0) throws, every field keeps its previous
+            ' value, and the exception is passed on to the caller.
             If r Is Nothing Then r = Rows(0)
             ' Fields are assigned in order inside one Try. If a read fails partway, for
             ' example on a misspelled column name, the fields before it are updated and the
-            ' rest keep their old values, with no error reported.
+            ' rest keep their old values, and the error is passed on to the caller.
             Me.ASIENT_ = FuncionesComunes.NNInt32(r("ASIENT"))
             Me.UNINEG_ = FuncionesComunes.NNInt16(r("UNINEG"))
             Me.FECHA_ = FuncionesComunes.NNDateTime(r("FECHA"))
@@ -226,7 +226,7 @@ Public Class MOVCONTABLES
             Me.FECCAE_ = FuncionesComunes.NNDateTime(r("FECCAE"))
             Me.CAE_ID_ = FuncionesComunes.NNInt32(r("CAE_ID"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     ''' <summary>
