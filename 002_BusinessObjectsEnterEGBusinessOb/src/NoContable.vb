@@ -19,7 +19,7 @@ Public Class NoContable
     Public Sub GetMovNoContable(ByVal nInt As Integer, ByRef ds As System.Data.DataSet)
         ' ds is ByRef, so a caller passing Nothing receives a new data set; an existing one is
         ' cleared first.
-        If ds Is Nothing Then ds = New DataSet Else ds.Clear()
+        If ds Is Nothing Then ds = New DataSet Else ds.Reset()
         Dim o As New MOVNOCONTABLES(EN)
         o.NUMINT_ = nInt
         If o.Validar Then
@@ -30,7 +30,7 @@ Public Class NoContable
 
         Dim oUS As New USUARIOS(EN)
         oUS.NUMERO_ = o.RESPON_
-        ' USUARIOS, LISTAPRECIOS and CUENTAS are added only when found, yet the import reads
+        ' USUARIOS and CUENTAS are added only when found, yet the import reads
         ' Rows(0) of each unchecked, so a missing one makes the import throw.
         If oUS.Validar Then ds.Tables.Add(oUS.dt)
 
@@ -195,9 +195,11 @@ Public Class NoContable
                 End If
             Next
             Dim olp As New LISTAPRECIOS(ENr)
-            olp.SetProperty(ds.Tables("LISTAPRECIOS").Rows(0))
-            If Not olp.Validar Then
-                If Not olp.Agregar Then Err.Raise(1, "DLL", "Error al agregar la lista de precio: " & olp.DESCRI_)
+            If ds.Tables.Contains("LISTAPRECIOS") Then
+                olp.SetProperty(ds.Tables("LISTAPRECIOS").Rows(0))
+                If Not olp.Validar Then
+                    If Not olp.Agregar Then Err.Raise(1, "DLL", "Error al agregar la lista de precio: " & olp.DESCRI_)
+                End If
             End If
             Dim oCTa As New CUENTAS(ENr)
             oCTa.SetProperty(ds.Tables("CUENTAS").Rows(0))
@@ -394,10 +396,12 @@ Public Class NoContable
             Next
             Dim oven2 As New VENDEDORES(ENr)
             ' This is the document's seller, not the account's seller stored in VENPER.
-            oven2.NUMERO_ = NNInt16(ds.Tables("VENDEDORES").Rows(0).Item("numero"))
-            If Not oven2.Validar Then
-                oven2.SetProperty(ds.Tables("VENDEDORES").Rows(0))
-                If Not oven2.Agregar Then Err.Raise(1, "DLL", "No se pudo agregar el vendedor: " & oven2.NOMBRE_)
+            If ds.Tables.Contains("VENDEDORES") Then
+                oven2.NUMERO_ = NNInt16(ds.Tables("VENDEDORES").Rows(0).Item("numero"))
+                If Not oven2.Validar Then
+                    oven2.SetProperty(ds.Tables("VENDEDORES").Rows(0))
+                    If Not oven2.Agregar Then Err.Raise(1, "DLL", "No se pudo agregar el vendedor: " & oven2.NOMBRE_)
+                End If
             End If
 
             ' Only the first transport row is imported. Transport companies match by CUIT,
