@@ -75,7 +75,7 @@ Public Class ORDEN_REPARACION
         Try
             ' If r is omitted, the first row is read, and a ByRef caller variable holding
             ' Nothing is replaced by that row. If the table is empty or a column read fails,
-            ' the catch stops the copy. Fields read before the failure hold the new values and
+            ' the catch stops the copy and rethrows. Fields read before the failure hold the new values and
             ' the rest keep the old ones.
             If r Is Nothing Then r = Me.Rows(0)
             NUMERO_ = NNInt32(r("NUMERO"))
@@ -104,6 +104,7 @@ Public Class ORDEN_REPARACION
             TABLA_ = NNString(r("TABLA"))
             HORENT_ = NNDateTime(r("HORENT"))
         Catch expr As Exception
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)
