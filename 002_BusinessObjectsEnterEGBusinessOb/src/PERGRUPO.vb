@@ -37,7 +37,7 @@ Public Class PERGRUPO
             CASOUS_ = NNString(r("CASOUS"))
             GRUPO_ = NNInt16(r("GRUPO"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
