@@ -34,7 +34,7 @@ Public Class PERUSUARIOS
 
         Try
             ' With no row given, the first row is used and passed back through the ByRef r. On an
-            ' empty table the error is swallowed and the fields stay as they were.
+            ' empty table the error reaches the caller and the fields stay as they were.
             If r Is Nothing Then
                 r = Rows(0)
             End If
@@ -42,7 +42,7 @@ Public Class PERUSUARIOS
             USUARI_ = NNInt16(r("USUARI"))
             HABILI_ = NNInt16(r("HABILI"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
