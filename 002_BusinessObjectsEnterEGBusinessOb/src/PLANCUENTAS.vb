@@ -59,7 +59,7 @@ Public Class PLANCUENTAS
 
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
 
-        ' Any exception is swallowed. If MONEDA is missing from r, for example, PRESUP_ and
+        ' Any exception is passed on to the caller. If MONEDA is missing from r, for example, PRESUP_ and
         ' everything before it are updated, while MONEDA_ and PERCEP_ keep their old values.
         Try
             ' With no row given, the first row is read and handed back through the ByRef r.
@@ -82,7 +82,7 @@ Public Class PLANCUENTAS
             MONEDA_ = NNInt16(r("MONEDA"))
             PERCEP_ = NNInt16(r("PERCEP"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
