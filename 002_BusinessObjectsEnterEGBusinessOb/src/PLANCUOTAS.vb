@@ -63,6 +63,7 @@ Public Class PLANCUOTAS
             TASINT_ = NNDecimal(r.Item("TASINT"))
             OBSERV_ = NNString(r.Item("OBSERV"))
         Catch ex As System.Exception
+            Throw
         End Try
     End Sub
 End Class
