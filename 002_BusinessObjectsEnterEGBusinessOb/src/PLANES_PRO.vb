@@ -51,6 +51,7 @@ Public Class PLANES_PRO
             RESPON_ = NNInt16(r.Item("RESPON"))
             OBSERV_ = NNString(r.Item("OBSERV"))
         Catch ex As System.Exception
+            Throw
         End Try
     End Sub
 End Class
