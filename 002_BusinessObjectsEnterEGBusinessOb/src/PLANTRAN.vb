@@ -95,6 +95,7 @@ Public Class PLANTRAN
             FECNOV_ = NNDateTime(r.Item("FECNOV"))
             OBSERV_ = NNString(r.Item("OBSERV"))
         Catch ex As System.Exception
+            Throw
         End Try
     End Sub
 End Class
