@@ -44,6 +44,7 @@ Public Class PRECIOS_X_LISTAPRE
             CODART_ = NNString(r.Item("CODART"))
             PRECIO_ = NNDecimal(r.Item("PRECIO"))
         Catch ex As System.Exception
+            Throw
         End Try
     End Sub
 End Class
