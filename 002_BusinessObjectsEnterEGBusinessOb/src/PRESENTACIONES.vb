@@ -36,6 +36,7 @@ Public Class PRESENTACIONES
             NUMERO_ = NNInt16(r.Item("NUMERO"))
             NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As System.Exception
+            Throw
         End Try
     End Sub
 End Class
