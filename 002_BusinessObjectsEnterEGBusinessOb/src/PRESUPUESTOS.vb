@@ -65,6 +65,7 @@ Public Class PRESUPUESTOS
             FEULMO_ = NNDateTime(r.Item("FEULMO"))
             CUENTA_ = NNInt32(r.Item("CUENTA"))
         Catch ex As System.Exception
+            Throw
         End Try
     End Sub
 End Class
