@@ -46,6 +46,7 @@ Public Class PROCESOS_ART
             ESEXTE_ = NNInt16(r.Item("ESEXTE"))
             SUMSTK_ = NNInt16(r.Item("SUMSTK"))
         Catch ex As System.Exception
+            Throw
         End Try
     End Sub
 End Class
