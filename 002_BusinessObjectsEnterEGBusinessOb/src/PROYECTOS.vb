@@ -45,7 +45,7 @@ Public Class PROYECTOS
     End Sub
 
     ''' <summary>
-    ''' An empty table or an unreadable value is swallowed. Fields after the failing one keep their
+    ''' An empty table or an unreadable value is raised to the caller. Fields after the failing one keep their
     ''' previous values, so a reused instance can mix two records.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
@@ -65,6 +65,7 @@ Public Class PROYECTOS
             PORUTI_ = NNDecimal(r("PORUTI"))
             TOTAL_ = NNDecimal(r("TOTAL"))
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
