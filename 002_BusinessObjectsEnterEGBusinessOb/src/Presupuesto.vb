@@ -142,6 +142,7 @@ Public Class ASIXCAJA
             NROMOV_ = NNInt32(r("NROMOV"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -210,6 +211,7 @@ Public Class ASIXCANCELATORIOS
             NUMASI_ = NNInt32(r("NUMASI"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -294,7 +296,7 @@ Public Class AUTOASIENTO
             CENCOS_ = NNInt16(r("CENCOS"))
             DEFECT_ = NNInt16(r("DEFECT"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -393,7 +395,7 @@ Public Class AVANCEXPROYECTO
             PORCEN_ = NNDecimal(r("PORCEN"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -463,7 +465,7 @@ Public Class BANCOS
             NOMBRE_ = NNString(r("NOMBRE"))
             CUENTA_ = NNInt32(r("CUENTA"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -533,7 +535,7 @@ Public Class BILLETES
             CANTID_ = NNInt16(r("CANTID"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -569,7 +571,7 @@ Public Class BILLETES
         ' The pair CAJA, TIPO must be unique, so there is one count per banknote type per
         ' CAJA.
         PrimaryKey = DClave
-        Columns("CAJA").ExtendedProperties.Add("TF->MOVCAJAS", "NROMOV")
+        Columns("CAJA").ExtendedProperties.Add("TF->CAJAS", "NUMERO")
         Columns("TIPO").ExtendedProperties.Add("TF->TIPOMONEDAS", "NUMERO")
     End Sub
 
@@ -607,7 +609,7 @@ Public Class CAJAS
             UNINEG_ = NNInt16(r("UNINEG"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
