@@ -29,8 +29,8 @@ Public Class REGIBR
     End Sub
 
     ''' <summary>
-    ''' Reads Rows(0) when r is Nothing. Errors are swallowed and can leave the fields partly
-    ''' updated.
+    ''' Reads Rows(0) when r is Nothing. Errors are passed to the caller and can leave the fields
+    ''' partly updated.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -41,7 +41,7 @@ Public Class REGIBR
             ALICUO_ = NNDecimal(r("ALICUO"))
             CALNET_ = NNInt16(r("CALNET"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
