@@ -31,8 +31,8 @@ Public Class REPORTES
         Rows.Add(NewDataRow)
     End Sub
     ''' <summary>
-    ''' With no row given, uses Rows(0) and returns it through ByRef. Exceptions are swallowed,
-    ''' leaving the later fields unchanged.
+    ''' With no row given, uses Rows(0) and returns it through ByRef. Exceptions are passed
+    ''' on to the caller.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -43,6 +43,7 @@ Public Class REPORTES
             DESCRI_ = NNString(r("DESCRI"))
             REPORT_ = NNString(r("REPORT"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)
