@@ -79,10 +79,10 @@ Public Class Servicios
                         TRANAC.ESTADO_ = 2
                         TRANAC.OBSERV_ &= Observ
                     Else
-                        ' Only a row's first failure is logged and re-stated. A row already in
-                        ' state 3 that fails again keeps state 3, and its new message reaches
-                        ' neither ArchLog nor OBSERV_.
-                        If TRANAC.ESTADO_ = 1 Then
+                        ' Only a row's first failure, or a cancellation, is logged and re-stated.
+                        ' A row already in state 3 that fails again without a cancellation keeps
+                        ' state 3, and its new message reaches neither ArchLog nor OBSERV_.
+                        If TRANAC.ESTADO_ = 1 Or TRANAC.PKDEST_ = -1 Then
                             File.AppendAllText(ArchLog, Observ)
                             If TRANAC.PKDEST_ = -1 Then
                                 TRANAC.ESTADO_ = 4
