@@ -25,7 +25,7 @@ Public Class Stock
         If ds Is Nothing Then
             ds = New DataSet
         Else
-            ds.Clear()
+            ds.Tables.Clear()
         End If
         Dim movart As MOV_ARTICULOS
         movart = New MOV_ARTICULOS(EN)
@@ -115,14 +115,16 @@ Public Class Stock
             ENr.db.InicioTransaccion()
             Dim u As USUARIOS
             u = New USUARIOS(ENr)
-            u.SetProperty(ds.Tables("USUARIOS").Rows(0))
-            ENr.db.AddParameter("@1", u.LOGIN_)
-            ' The user is matched by login because user numbers differ between databases. An
-            ' unknown user is inserted, and its number becomes the movement's RESPON.
-            u.NUMERO_ = ENr.db.GetNumber("select numero from usuarios where login=@1")
-            If u.NUMERO_ = 0 Then
-                If Not u.Agregar() Then
-                    Err.Raise(1, "DLL", "No se pudo agregar el usuario responsable: " & u.NOMBRE_)
+            If ds.Tables.Contains("USUARIOS") Then
+                u.SetProperty(ds.Tables("USUARIOS").Rows(0))
+                ENr.db.AddParameter("@1", u.LOGIN_)
+                ' The user is matched by login because user numbers differ between databases. An
+                ' unknown user is inserted, and its number becomes the movement's RESPON.
+                u.NUMERO_ = ENr.db.GetNumber("select numero from usuarios where login=@1")
+                If u.NUMERO_ = 0 Then
+                    If Not u.Agregar() Then
+                        Err.Raise(1, "DLL", "No se pudo agregar el usuario responsable: " & u.NOMBRE_)
+                    End If
                 End If
             End If
             Dim mov As MOV_ARTICULOS
@@ -252,11 +254,12 @@ Public Class Stock
                 det.NROINT_ = mov.NROINT_
                 ENr.db.AddParameter("@1", det.CTRCOM_)
                 ENr.db.AddParameter("@2", mov.INTDEP_)
+                ENr.db.AddParameter("@3", mov.NRODEP_)
                 ' This resolves CTRCOM to a local item number. It looks for an item already
-                ' saved under a header whose INTDEP is this same source movement and whose
+                ' saved under a header whose INTDEP and NRODEP identify this same source movement and whose
                 ' TRANID equals the source CTRCOM. Items inserted earlier in this loop are
                 ' found this way. When there is no match, the item points to itself.
-                det.CTRCOM_ = ENr.db.GetNumber("select d.numero from det_mov_articulos d inner join mov_articulos m on d.nroint=m.nroint where m.intdep=@2 and coalesce(d.tranid,0)=@1")
+                det.CTRCOM_ = ENr.db.GetNumber("select d.numero from det_mov_articulos d inner join mov_articulos m on d.nroint=m.nroint where m.intdep=@2 and m.nrodep=@3 and coalesce(d.tranid,0)=@1")
                 If det.CTRCOM_ = 0 Then
                     det.CTRCOM_ = det.NUMERO_
                 End If
