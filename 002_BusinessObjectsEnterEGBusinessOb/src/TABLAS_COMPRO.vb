@@ -29,6 +29,7 @@ Public Class TABLAS_COMPRO
             CODIGO_ = NNString(r("CODIGO"))
             DESCRI_ = NNString(r("DESCRI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
