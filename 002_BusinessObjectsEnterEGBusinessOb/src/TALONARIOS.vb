@@ -50,7 +50,7 @@ Public Class TALONARIOS
 
     ''' <summary>
     ''' Fields are read in column order. If a read throws, the fields after it keep their old values
-    ''' and nothing is reported.
+    ''' and the exception is passed on to the caller.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -73,6 +73,7 @@ Public Class TALONARIOS
             LOCAL_ = NNInt16(r("LOCAL"))
             CONCAE_ = NNInt16(r("CONCAE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
