@@ -450,7 +450,7 @@ Public Class TRANSACCIONES : Inherits Tabla
             HORA_ = NNDateTime(r("HORA"))
 
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)
