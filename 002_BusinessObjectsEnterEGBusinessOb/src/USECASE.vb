@@ -50,8 +50,8 @@ Public Class USECASE
     End Sub
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Any exception is swallowed. Fields assigned before the failure keep their new values and
-        ' the rest keep their old ones, with no error reported.
+        ' Any exception is passed on to the caller. Fields assigned before the failure keep their new
+        ' values and the rest keep their old ones.
         Try
             ' With no row passed, the first row is used, and because r is ByRef that row is handed
             ' back to the caller. On an empty table Rows(0) throws and no field changes.
@@ -73,6 +73,7 @@ Public Class USECASE
             Me.WEBMNU_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("WEBMNU"))
             Me.WEBURL_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("WEBURL"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
