@@ -54,7 +54,7 @@ Public Class ASIENTOS
 
     ''' <summary>
     ''' With no row given, Rows(0) is read and returned through r. Errors, including an empty table,
-    ''' are swallowed after a partial update.
+    ''' are passed on to the caller, possibly after a partial update.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -77,6 +77,7 @@ Public Class ASIENTOS
             SUBTIP_ = NNInt16(r("SUBTIP"))
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
