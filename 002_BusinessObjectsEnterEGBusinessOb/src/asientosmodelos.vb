@@ -35,6 +35,7 @@ Public Class ASIENTOSMODELOS
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
