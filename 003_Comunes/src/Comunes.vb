@@ -155,6 +155,7 @@ Public Class Servidor
     Public ReadOnly Property Estado As eEstadosDeConexion
         Get
             Dim dt As DataTable
+            Estado = eEstadosDeConexion.OffLine
             Try
                 dt = BM.GetInfo
                 If dt.Rows.Count > 0 Then
