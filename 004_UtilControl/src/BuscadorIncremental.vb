@@ -9,6 +9,7 @@ Public Class BuscadorIncremental
     Public Event ItemSeleccionado()
     Private WithEvents Worker As System.ComponentModel.BackgroundWorker
     Private WithEvents Menu1 As ContextMenuStrip
+    Private Cerrado As Boolean
 
     Private Sub BuscadorIncremental_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Down Then
@@ -21,6 +22,7 @@ Public Class BuscadorIncremental
             Menu1.AutoClose = True
             Menu1.Hide()
             Menu1.Items.Clear()
+            Cerrado = True
             Text = ""
         End If
     End Sub
@@ -29,6 +31,8 @@ Public Class BuscadorIncremental
         Menu1.Hide()
     End Sub
     Private Sub BuscadorIncremental_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
+        Cerrado = Cerrado AndAlso Text = ""
+        If Cerrado Then Exit Sub
         ' Picking an item writes its Tag into Text, so this stops that from starting a new search.
         If UltimoItemSeleccionado IsNot Nothing AndAlso UltimoItemSeleccionado.Tag.ToString = Text Then Exit Sub
         If Not Worker.IsBusy Then
@@ -50,6 +54,10 @@ Public Class BuscadorIncremental
         Worker = New System.ComponentModel.BackgroundWorker
         Worker.WorkerSupportsCancellation = True
     End Sub
+    Private Sub BuscadorIncremental_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        Menu1.Dispose()
+        Worker.Dispose()
+    End Sub
 
 
     Private Sub Worker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles Worker.DoWork
@@ -61,10 +69,16 @@ Public Class BuscadorIncremental
     Private Sub Worker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles Worker.RunWorkerCompleted
         ' A stale result is dropped and the search reruns for the current text, so only a list
         ' that matches the box is shown.
+        If Cerrado OrElse IsDisposed Then Exit Sub
         If UltimaBusqueda = Text Then
             Dim item As ToolStripItem
             Menu1.Items.Clear()
-            If dt.Rows.Count > 0 Then
+            If e.Error IsNot Nothing Then
+                Menu1.AutoClose = True
+                Menu1.Hide()
+                Exit Sub
+            End If
+            If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                 For Each r As DataRow In dt.Rows
                     item = Menu1.Items.Add(FormatTexto(r.Item(1).ToString, Text))
                     ' Column 0 is the key and column 1 the display text.
