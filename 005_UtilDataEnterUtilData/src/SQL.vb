@@ -20,6 +20,7 @@ Public Class SQL
 
     Private WithEvents FbBack As FbBackup
     Private WithEvents FbRest As FbRestore
+    Private BackupOk As Boolean
 
     Public Event BackupServiceOutput(ByVal msg As String)
     Public Event RestoreServiceOutput(ByVal msg As String)
@@ -242,6 +243,7 @@ Public Class SQL
         ' BackupServiceOutput, is raised on the worker thread.
         Dim bkpThread As New Threading.Thread(AddressOf DoBackup)
         RaiseEvent BackupServiceOutput("Inicio Backup: " & TimeOfDay.ToLongTimeString)
+        BackupOk = False
         bkpThread.Start()
         Do Until bkpThread.IsAlive = False
             ' Abort is only tried while the worker is in the Running state. In any other state the
@@ -255,6 +257,7 @@ Public Class SQL
         RaiseEvent BackupServiceOutput("Fin Backup: " & TimeOfDay.ToLongTimeString)
         bkpThread = Nothing
         FbBack = Nothing
+        If Not BackupOk Or CancelarHilo Then Exit Sub
 
         ' The restore below uses the Create flag, so the target is dropped first. Any drop error,
         ' such as the database not existing, is ignored.
@@ -278,7 +281,7 @@ Public Class SQL
         Dim rstThread As New Threading.Thread(AddressOf DoRestore)
         RaiseEvent RestoreServiceOutput("Inicio Restore: " & TimeOfDay.ToLongTimeString)
         rstThread.Start()
-        ' Cancelling during the backup does not skip the restore. The flag is checked again here,
+        ' Cancelling during the backup skips the restore. The flag is checked again here,
         ' and the restore is aborted on this loop.
         Do Until rstThread.IsAlive = False
             If CancelarHilo And rstThread.ThreadState = System.Threading.ThreadState.Running Then
@@ -295,9 +298,10 @@ Public Class SQL
 
     Private Sub DoBackup()
         ' Any failure ends the thread after the message box, so the polling loop in BackUp still
-        ' exits and the restore still runs.
+        ' exits and the restore is skipped.
         Try
             FbBack.Execute()
+            BackupOk = True
         Catch ex As Exception
             MsgBox("Ha ocurrido un error al leer la base de datos.", MsgBoxStyle.Critical)
         End Try
@@ -352,7 +356,7 @@ Public Class SQL
             Case "bigint"
                 Return "System.Int64"
             Case "blob"
-                Return "System.Byte"
+                Return "System.Byte[]"
             Case "char"
                 Return "System.String"
             Case "date"
