@@ -82,7 +82,7 @@ Public Class Contable
     If ds Is Nothing Then
       ds = New DataSet
     Else
-      ds.Clear()
+      ds.Tables.Clear()
     End If
 
     '*********************************************************************
@@ -97,7 +97,7 @@ Public Class Contable
     End If
 
     userG = New USUARIOS(EN)
-    ' SaveMovContables matches the responsible user by login and needs this table.
+    ' SaveMovContables matches the responsible user by login through this table.
     userG.NUMERO_ = asi.RESPON_
     If userG.Validar Then
       ds.Tables.Add(userG.dt)
@@ -395,8 +395,8 @@ Public Class Contable
   ''' Copies a voucher loaded by GetMovContable into the database of ENr as a new voucher, inside
   ''' one transaction, and returns the new voucher number. Source records are matched in the
   ''' target by natural keys (login, CUIT, names, serial text) or by the pair TRANDE/TRANID,
-  ''' holding the source ASIDEP_ and the source key; missing ones are added. USUARIOS,
-  ''' LISTAPRECIOS, CUENTAS, MOVCONTABLES and ASIENTOS must each have a first row, and the list
+  ''' holding the source ASIDEP_ and the source key; missing ones are added. USUARIOS and
+  ''' LISTAPRECIOS are optional; CUENTAS, MOVCONTABLES and ASIENTOS must each have a first row, and the list
   ''' tables read unconditionally must exist in ds. Any failure rolls everything back and
   ''' rethrows.
   ''' </summary>
@@ -467,12 +467,14 @@ Public Class Contable
       userG = New USUARIOS(ENr)
       ' Users are matched by login because numbers differ between databases. A user not found is
       ' added from the source row.
-      userG.SetProperty(ds.Tables("USUARIOS").Rows(0))
-      ENr.db.AddParameter("@1", userG.LOGIN_)
-      userG.NUMERO_ = ENr.db.GetNumber("select numero from usuarios where login=@1")
-      If userG.NUMERO_ = 0 Then
-        If Not userG.Agregar Then
-          Err.Raise(1, "DLL", "No se pudo agregar el usuario responsable: " & userG.NOMBRE_)
+      If ds.Tables.Contains("USUARIOS") Then
+        userG.SetProperty(ds.Tables("USUARIOS").Rows(0))
+        ENr.db.AddParameter("@1", userG.LOGIN_)
+        userG.NUMERO_ = ENr.db.GetNumber("select numero from usuarios where login=@1")
+        If userG.NUMERO_ = 0 Then
+          If Not userG.Agregar Then
+            Err.Raise(1, "DLL", "No se pudo agregar el usuario responsable: " & userG.NOMBRE_)
+          End If
         End If
       End If
 
@@ -491,10 +493,12 @@ Public Class Contable
 
       'Lista de precios
       lpG = New LISTAPRECIOS(ENr)
-      lpG.SetProperty(ds.Tables("LISTAPRECIOS").Rows(0))
-      If Not lpG.Validar Then
-        If Not lpG.Agregar Then
-          Err.Raise(1, "DLL", "Error al agregar la lista de precio: " & lpG.DESCRI_)
+      If ds.Tables.Contains("LISTAPRECIOS") Then
+        lpG.SetProperty(ds.Tables("LISTAPRECIOS").Rows(0))
+        If Not lpG.Validar Then
+          If Not lpG.Agregar Then
+            Err.Raise(1, "DLL", "Error al agregar la lista de precio: " & lpG.DESCRI_)
+          End If
         End If
       End If
 

@@ -30,8 +30,8 @@ Public Class NoContable
 
         Dim oUS As New USUARIOS(EN)
         oUS.NUMERO_ = o.RESPON_
-        ' USUARIOS and CUENTAS are added only when found, yet the import reads
-        ' Rows(0) of each unchecked, so a missing one makes the import throw.
+        ' CUENTAS is added only when found, yet the import reads its Rows(0)
+        ' unchecked, so a missing one makes the import throw.
         If oUS.Validar Then ds.Tables.Add(oUS.dt)
 
         Dim oCC As New CENTROS_COSTO(EN)
@@ -180,11 +180,13 @@ Public Class NoContable
             ENr.db.InicioTransaccion()
 
             Dim Usua As New USUARIOS(ENr)
-            Usua.SetProperty(ds.Tables("USUARIOS").Rows(0))
-            ENr.db.AddParameter("@1", Usua.LOGIN_)
-            Usua.NUMERO_ = ENr.db.GetNumber("select numero from usuarios where login=@1")
-            If Usua.NUMERO_ = 0 Then
-                If Not Usua.Agregar() Then Err.Raise(1, "DLL", "No se pudo agregar el usuario responsable: " & Usua.NOMBRE_)
+            If ds.Tables.Contains("USUARIOS") Then
+                Usua.SetProperty(ds.Tables("USUARIOS").Rows(0))
+                ENr.db.AddParameter("@1", Usua.LOGIN_)
+                Usua.NUMERO_ = ENr.db.GetNumber("select numero from usuarios where login=@1")
+                If Usua.NUMERO_ = 0 Then
+                    If Not Usua.Agregar() Then Err.Raise(1, "DLL", "No se pudo agregar el usuario responsable: " & Usua.NOMBRE_)
+                End If
             End If
 
             Dim oCC As New CENTROS_COSTO(ENr)
