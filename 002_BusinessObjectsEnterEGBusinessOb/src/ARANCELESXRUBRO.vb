@@ -34,6 +34,7 @@ RUBRO_ = NNInt16(r("RUBRO"))
 PORCEN_ = NNDecimal(r("PORCEN"))
 
 Catch e As Exception
+Throw
 End Try
 
 End Sub

@@ -31,8 +31,8 @@ Public Class ARTICULOS_X_PROVEEDOR
     End Sub
 
     ''' <summary>
-    ''' Same contract as in ARTICULOS: rows are read by name, and any failure is swallowed with the
-    ''' fields left partly updated.
+    ''' Same contract as in ARTICULOS: rows are read by name, and any failure is passed on to the
+    ''' caller with the fields left partly updated.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -46,6 +46,7 @@ Public Class ARTICULOS_X_PROVEEDOR
             PROCES_ = NNInt16(r("PROCES"))
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

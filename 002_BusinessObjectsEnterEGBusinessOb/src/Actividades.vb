@@ -35,6 +35,7 @@ NUMERO_ = NNInt16(r("NUMERO"))
 NOMBRE_ = NNString(r("NOMBRE"))
 
 Catch e As Exception
+Throw
 End Try
 
 End Sub

@@ -50,8 +50,8 @@ End Sub
 Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 ' Carga las variables de la fila pasada en r. Si se omite, trabaja sobre la fila 0
 Try
-' Any error is swallowed, including an empty table. Fields read before the failure
-' keep their new values, and the rest keep their old ones.
+' Any error is passed on to the caller, including an empty table. Fields read
+' before the failure keep their new values, and the rest keep their old ones.
 If r Is Nothing Then r = Rows(0)
 ' Here NUMERO is Int32, unlike the Short keys of the other tables, so it is read
 ' through NNInt32 into an Integer field.
@@ -70,6 +70,7 @@ INICIO_ = NNDateTime(r("INICIO"))
 HORA_ = NNDateTime(r("HORA"))
 
 Catch e As Exception
+Throw
 End Try
 
 End Sub

@@ -31,13 +31,14 @@ Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 ' Carga las variables de la fila pasada en r. Si se omite, trabaja sobre la fila 0
 Try
 If r Is Nothing Then r = Rows(0)
-' Any failure is swallowed, including there being no rows, and the remaining
-' fields keep their previous values.
+' Any failure is passed on to the caller, including there being no rows, and
+' the remaining fields keep their previous values.
 NUMERO_ = NNInt32(r("NUMERO"))
 NOMBRE_ = NNString(r("NOMBRE"))
 ALICUO_ = NNDecimal(r("ALICUO"))
 
 Catch e As Exception
+Throw
 End Try
 
 End Sub

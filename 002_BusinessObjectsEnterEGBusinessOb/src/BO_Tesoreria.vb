@@ -215,6 +215,7 @@ Public Class CTACAJA
             CTACAJ_ = NNString(r.Item("CTACAJ"))
             CAJA_ = NNInt16(r.Item("CAJA"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -293,6 +294,7 @@ Public Class COTIZACIONES
             TASA_ = NNDecimal(r.Item("TASA"))
             RESPEC_ = NNInt16(r.Item("RESPEC"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -366,6 +368,7 @@ Public Class CONCEPTOSOR
             NOMBRE_ = NNString(r.Item("NOMBRE"))
             PRECIO_ = NNDecimal(r.Item("PRECIO"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -449,6 +452,7 @@ Public Class CONCEPTOS_CASH
             FORMUL_ = NNString(r.Item("FORMUL"))
             NUMINT_ = NNInt32(r.Item("NUMINT"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -533,6 +537,7 @@ Public Class CONGAN
             NUMERO_ = NNInt16(r.Item("NUMERO"))
             NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -85,7 +85,7 @@ Public Class DETMOVCONTABLES
             PRESEN_ = NNDecimal(r("PRESEN"))
             IMPINT_ = NNDecimal(r("IMPINT"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

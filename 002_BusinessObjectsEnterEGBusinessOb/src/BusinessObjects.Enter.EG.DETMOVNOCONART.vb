@@ -96,7 +96,7 @@ Public Class DETMOVNOCONART
             IMPINT_ = NNDecimal(r("IMPINT"))
             TRANID_ = NNInt32(r("TRANID"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

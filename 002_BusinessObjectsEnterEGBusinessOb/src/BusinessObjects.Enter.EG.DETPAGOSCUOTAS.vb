@@ -33,7 +33,8 @@ Public Class DETPAGOSCUOTAS
         Me.Rows.Add(r)
     End Sub
     ''' <summary>
-    ''' Reads the given row, or row 0. On an empty table the Catch leaves the fields unchanged.
+    ''' Reads the given row, or row 0. On an empty table the Catch passes the error on and
+    ''' leaves the fields unchanged.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
         Try
@@ -46,7 +47,7 @@ Public Class DETPAGOSCUOTAS
             FECHA_ = NNDateTime(r("FECHA"))
             TASINT_ = NNDecimal(r("TASINT"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

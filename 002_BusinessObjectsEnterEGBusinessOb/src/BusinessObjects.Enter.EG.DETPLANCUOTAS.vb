@@ -29,7 +29,8 @@ Public Class DETPLANCUOTAS
         Me.Rows.Add(r)
     End Sub
     ''' <summary>
-    ''' Reads the given row, or row 0. On an empty table the Catch leaves the fields unchanged.
+    ''' Reads the given row, or row 0. On an empty table the Catch passes the error on and
+    ''' leaves the fields unchanged.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
         Try
@@ -41,7 +42,7 @@ Public Class DETPLANCUOTAS
             FECVEN_ = NNDateTime(r("FECVEN"))
             MONTO_ = NNDecimal(r("MONTO"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

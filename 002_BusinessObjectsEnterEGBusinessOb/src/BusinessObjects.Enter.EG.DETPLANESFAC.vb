@@ -27,7 +27,8 @@ Public Class DETPLANESFAC
         Me.Rows.Add(r)
     End Sub
     ''' <summary>
-    ''' Reads the given row, or row 0. On an empty table the Catch leaves the fields unchanged.
+    ''' Reads the given row, or row 0. On an empty table the Catch passes the error on and
+    ''' leaves the fields unchanged.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
         Try
@@ -38,7 +39,7 @@ Public Class DETPLANESFAC
             CANTID_ = NNDecimal(r("CANTID"))
             MONTO_ = NNDecimal(r("MONTO"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

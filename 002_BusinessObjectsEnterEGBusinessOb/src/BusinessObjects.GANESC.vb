@@ -46,6 +46,7 @@ Public Class GANESC
       FIJO_ = NNDecimal(r("FIJO"))
       ALICUO_ = NNDecimal(r("ALICUO"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

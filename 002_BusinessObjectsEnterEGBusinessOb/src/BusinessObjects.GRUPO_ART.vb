@@ -36,10 +36,11 @@ Public Class GRUPO_ART
       If r Is Nothing Then r = Rows(0)
       PADRE_ = NNString(r("PADRE"))
       HIJO_ = NNString(r("HIJO"))
-      ' Any exception is swallowed, so fields read before a failure keep their new values and
-      ' later ones keep their old values.
+      ' Any exception is passed on to the caller, so fields read before a failure keep their
+      ' new values and later ones keep their old values.
       CANTID_ = NNDecimal(r("CANTID"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

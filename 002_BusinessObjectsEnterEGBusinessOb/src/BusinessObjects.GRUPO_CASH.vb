@@ -27,12 +27,13 @@ Public Class GRUPO_CASH
 
   Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
     Try
-      ' If no row is loaded and r is omitted, Rows(0) throws and the catch leaves every field
-      ' unchanged.
+      ' If no row is loaded and r is omitted, Rows(0) throws and the catch passes the error
+      ' on and leaves every field unchanged.
       If r Is Nothing Then r = Rows(0)
       NUMERO_ = NNInt16(r("NUMERO"))
       NOMBRE_ = NNString(r("NOMBRE"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

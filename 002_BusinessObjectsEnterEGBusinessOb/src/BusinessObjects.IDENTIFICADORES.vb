@@ -37,6 +37,7 @@ Public Class IDENTIFICADORES
       NOMBRE_ = NNString(r("NOMBRE"))
       VALIDA_ = NNInt16(r("VALIDA"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

@@ -43,6 +43,7 @@ Public Class IMAGENES
       PATORI_ = NNString(r("PATORI"))
       IMAGEN_ = NNByte(r("IMAGEN"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

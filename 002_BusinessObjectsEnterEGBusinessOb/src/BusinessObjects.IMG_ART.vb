@@ -35,6 +35,7 @@ Public Class IMG_ART
       CODART_ = NNString(r("CODART"))
       IMAGEN_ = NNInt32(r("IMAGEN"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

@@ -35,6 +35,7 @@ Public Class IMPUTACIONES
       NUMERO_ = NNInt16(r("NUMERO"))
       NOMBRE_ = NNString(r("NOMBRE"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

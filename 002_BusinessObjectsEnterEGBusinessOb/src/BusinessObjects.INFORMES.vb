@@ -34,6 +34,7 @@ Public Class INFORMES
       NUMERO_ = NNInt32(r("NUMERO"))
       NOMBRE_ = NNString(r("NOMBRE"))
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 

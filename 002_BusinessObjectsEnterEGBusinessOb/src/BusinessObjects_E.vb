@@ -167,7 +167,7 @@ Public Class CURRENTPC
             HOROUT_ = NNDateTime(r("HOROUT"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -258,7 +258,7 @@ Public Class DESCUENTOS_X_VTA
             PRIORI_ = NNInt16(r("PRIORI"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -344,7 +344,7 @@ Public Class DESPACHOS
             ESTADO_ = NNInt16(r("ESTADO"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

@@ -42,8 +42,9 @@ Public Class CANCELATORIOS
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With no row given, the first table row is read and, since r is ByRef, handed back to
-            ' the caller. An empty table makes Rows(0) throw, and the empty Catch then leaves
-            ' every field unchanged. A failure partway leaves the earlier fields updated.
+            ' the caller. An empty table makes Rows(0) throw, and the Catch passes the error on
+            ' and leaves every field unchanged. A failure partway leaves the earlier fields
+            ' updated.
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r("NUMINT"))
             UNINEG_ = NNInt16(r("UNINEG"))
@@ -57,6 +58,7 @@ Public Class CANCELATORIOS
             CUIT_ = NNString(r("CUIT"))
             OBSERV_ = NNString(r("OBSERV"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

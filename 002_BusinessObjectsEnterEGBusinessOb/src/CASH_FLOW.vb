@@ -53,7 +53,8 @@ Public Class CASH_FLOW
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' Reads the first row when none is passed and returns it through r. An empty table or
-            ' any failing read is swallowed, leaving the remaining fields as they were.
+            ' any failing read is passed on to the caller, leaving the remaining fields as they
+            ' were.
             If r Is Nothing Then r = Rows(0)
             CODIGO_ = NNString(r("CODIGO"))
             ORDEN_ = NNInt16(r("ORDEN"))
@@ -72,6 +73,7 @@ Public Class CASH_FLOW
             TAMANO_ = NNInt16(r("TAMANO"))
             LETRA_ = NNString(r("LETRA"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

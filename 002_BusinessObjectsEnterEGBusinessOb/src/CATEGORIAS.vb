@@ -21,11 +21,12 @@ Public Class CATEGORIAS
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             If r Is Nothing Then r = Rows(0)
-            ' An empty table or a failing read is swallowed, and the fields keep their previous
-            ' values.
+            ' An empty table or a failing read is passed on to the caller, and the fields keep
+            ' their previous values.
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

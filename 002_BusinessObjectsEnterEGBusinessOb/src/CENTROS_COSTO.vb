@@ -32,6 +32,7 @@ Public Class CENTROS_COSTO
             DESHAB_ = NNInt16(r("DESHAB"))
             UNINEG_ = NNInt16(r("UNINEG"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

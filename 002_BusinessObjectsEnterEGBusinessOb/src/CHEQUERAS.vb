@@ -39,6 +39,7 @@ Public Class CHEQUERAS
             TIPO_ = NNInt16(r("TIPO"))
             ANULAD_ = NNDateTime(r("ANULAD"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

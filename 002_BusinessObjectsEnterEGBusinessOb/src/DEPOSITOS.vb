@@ -54,7 +54,8 @@ Public Class DEPOSITOS
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With no row passed, the first row is read and, since r is ByRef, handed back to the
-            ' caller; on an empty table Rows(0) throws and the catch leaves every field unchanged.
+            ' caller; on an empty table Rows(0) throws and the catch passes the error on and
+            ' leaves every field unchanged.
             If r Is Nothing Then r = Rows(0)
 
             NUMERO_ = NNInt16(r("NUMERO"))
@@ -72,7 +73,7 @@ Public Class DEPOSITOS
             NUMSUC_ = NNInt16(r("NUMSUC"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

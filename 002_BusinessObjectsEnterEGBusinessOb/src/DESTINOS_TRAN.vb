@@ -44,9 +44,9 @@ Public Class DESTINOS_TRAN
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
 
-            ' An empty table makes Rows(0) throw, and the catch swallows it so the fields keep
-            ' their old values. A failure partway leaves earlier fields updated and later ones
-            ' stale.
+            ' An empty table makes Rows(0) throw, and the Catch passes it on to the caller so
+            ' the fields keep their old values. A failure partway leaves earlier fields
+            ' updated and later ones stale.
             If r Is Nothing Then r = Rows(0)
 
             NUMERO_ = NNInt16(r("NUMERO"))
@@ -58,7 +58,7 @@ Public Class DESTINOS_TRAN
             PASSWD_ = NNString(r("PASSWD"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Sub New(Optional ByRef ENr As Entorno = Nothing)

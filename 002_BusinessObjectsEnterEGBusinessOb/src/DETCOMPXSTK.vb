@@ -29,7 +29,7 @@ Public Class DETCOMPXSTK
          DETSTK_ = NNInt32(R.Item("DETSTK"))
 
       Catch ex As Exception
-
+         Throw
       End Try
    End Sub 'Set property
 

@@ -42,8 +42,8 @@ Public Class DETCONCEPTOSOR
 
     ''' <summary>
     ''' With no row given, this reads row 0 and hands it back through the ByRef argument. Every
-    ''' exception is swallowed. On an empty table the fields keep their earlier values, and a
-    ''' failure partway leaves them partly updated.
+    ''' exception is passed on to the caller. On an empty table the fields keep their earlier
+    ''' values, and a failure partway leaves them partly updated.
     ''' </summary>
     Public Overloads Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -60,6 +60,7 @@ Public Class DETCONCEPTOSOR
             CANTID_ = NNDecimal(r("CANTID"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -37,7 +37,8 @@ Public Class DETCONXNOCONXART
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed. If there is no row, the fields keep their old values.
+    ''' Exceptions are passed on to the caller. If there is no row, the fields keep
+    ''' their old values.
     ''' </summary>
     Public Overloads Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -52,6 +53,7 @@ Public Class DETCONXNOCONXART
             ORICON_ = NNInt16(r("ORICON"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -38,7 +38,8 @@ Public Class DETENCUESTAOR
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed. An empty table leaves the fields as they were.
+    ''' Exceptions are passed on to the caller. An empty table leaves the fields
+    ''' as they were.
     ''' </summary>
     Public Overloads Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -54,6 +55,7 @@ Public Class DETENCUESTAOR
             RESPUE_ = NNInt16(r("RESPUE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

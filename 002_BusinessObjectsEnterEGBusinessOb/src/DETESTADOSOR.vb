@@ -40,7 +40,8 @@ Public Class DETESTADOSOR
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed. On an empty table the fields keep their previous values.
+    ''' Exceptions are passed on to the caller. On an empty table the fields keep their
+    ''' previous values.
     ''' </summary>
     Public Overloads Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -58,6 +59,7 @@ Public Class DETESTADOSOR
             HORA_ = NNDateTime(r("HORA"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -39,7 +39,8 @@ Public Class DETESTILOSIMPRESION
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed. With no row, the fields are left unchanged.
+    ''' Exceptions are passed on to the caller. With no row, the fields are
+    ''' left unchanged.
     ''' </summary>
     Public Overloads Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -55,6 +56,7 @@ Public Class DETESTILOSIMPRESION
             XMLLAY_ = NNString(r("XMLLAY"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

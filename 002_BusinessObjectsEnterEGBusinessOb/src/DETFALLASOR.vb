@@ -35,7 +35,8 @@ Public Class DETFALLASOR
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed. An empty table leaves the fields holding their earlier values.
+    ''' Exceptions are passed on to the caller. An empty table leaves the fields holding their
+    ''' earlier values.
     ''' </summary>
     Public Overloads Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -50,6 +51,7 @@ Public Class DETFALLASOR
             DESCRI_ = NNString(r("DESCRI"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

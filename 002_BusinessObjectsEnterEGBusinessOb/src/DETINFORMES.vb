@@ -56,8 +56,8 @@ Public Class DETINFORMES
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed. If the table is empty, the fields keep their earlier values,
-    ''' and a failure partway leaves them partly updated.
+    ''' Exceptions are passed on to the caller. If the table is empty, the fields keep their
+    ''' earlier values, and a failure partway leaves them partly updated.
     ''' </summary>
     Public Overloads Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -83,6 +83,7 @@ Public Class DETINFORMES
             VISIBLE_ = NNInt16(r("VISIBLE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -23,12 +23,13 @@ Public Class DETPLANESXNOCON
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With no row given, the first row is read, and ByRef hands that row back to the
-            ' caller. On an empty table Rows(0) throws, and the empty Catch leaves the fields as
-            ' they were.
+            ' caller. On an empty table Rows(0) throws, and the Catch passes the error on and
+            ' leaves the fields as they were.
             If r Is Nothing Then r = Rows(0)
             DETPLA_ = NNInt32(r("DETPLA"))
             DETNOC_ = NNInt32(r("DETNOC"))
         Catch m As Exception
+            Throw
         End Try
     End Sub
     'CUstomizada Por Tablas

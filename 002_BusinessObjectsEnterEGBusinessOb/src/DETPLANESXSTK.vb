@@ -23,12 +23,13 @@ Public Class DETPLANESXSTK
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With no row given, the first row is read, and ByRef returns it to the caller. If any
-            ' read fails, the empty Catch keeps the fields already assigned and leaves the rest
-            ' unchanged.
+            ' read fails, the Catch passes the error on and keeps the fields already assigned and
+            ' leaves the rest unchanged.
             If r Is Nothing Then r = Rows(0)
             DETPLA_ = NNInt32(r("DETPLA"))
             DETSTK_ = NNInt32(r("DETSTK"))
         Catch m As Exception
+            Throw
         End Try
     End Sub
     'CUstomizada Por Tablas

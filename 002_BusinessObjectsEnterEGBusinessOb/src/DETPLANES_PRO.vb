@@ -34,8 +34,8 @@ Public Class DETPLANES_PRO
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
-            ' If a read fails partway, the empty Catch keeps the fields already copied and leaves
-            ' the later ones with their old values.
+            ' If a read fails partway, the Catch passes the error on and keeps the fields already
+            ' copied and leaves the later ones with their old values.
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r("NUMINT"))
             NUMPLA_ = NNInt32(r("NUMPLA"))
@@ -46,6 +46,7 @@ Public Class DETPLANES_PRO
             NUMPRO_ = NNInt16(r("NUMPRO"))
             PROVEE_ = NNInt32(r("PROVEE"))
         Catch m As Exception
+            Throw
         End Try
     End Sub
     'CUstomizada Por Tablas

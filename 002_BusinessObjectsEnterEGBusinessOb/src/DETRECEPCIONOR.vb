@@ -28,8 +28,8 @@ Public Class DETRECEPCIONOR
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
-            ' With no row given, the first row is read. A failure on an empty table is swallowed,
-            ' and the fields stay unchanged.
+            ' With no row given, the first row is read. A failure on an empty table is passed on
+            ' to the caller, and the fields stay unchanged.
             If r Is Nothing Then r = Rows(0)
             NUMERO_ = NNInt32(r("NUMERO"))
             ORDREP_ = NNInt32(r("ORDREP"))
@@ -37,6 +37,7 @@ Public Class DETRECEPCIONOR
             CHEKEA_ = NNInt16(r("CHEKEA"))
             DESCRI_ = NNString(r("DESCRI"))
         Catch m As Exception
+            Throw
         End Try
     End Sub
     'CUstomizada Por Tablas

@@ -31,7 +31,7 @@ Public Class DETREPUESTOSOR
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With no row given, the first row is read and returned through ByRef. Any failed read
-            ' is swallowed, and later fields keep their old values.
+            ' is passed on to the caller, and later fields keep their old values.
             If r Is Nothing Then r = Rows(0)
             NUMERO_ = NNInt32(r("NUMERO"))
             ORDREP_ = NNInt32(r("ORDREP"))
@@ -40,6 +40,7 @@ Public Class DETREPUESTOSOR
             PRECIO_ = NNDecimal(r("PRECIO"))
             NOMART_ = NNString(r("NOMART"))
         Catch m As Exception
+            Throw
         End Try
     End Sub
     'CUstomizada Por Tablas

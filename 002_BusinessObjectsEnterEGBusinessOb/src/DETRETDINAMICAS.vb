@@ -33,7 +33,7 @@ Public Class DETRETDINAMICAS
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With no row given, the first row is read and handed back through ByRef. Errors are
-            ' swallowed, so a failed read can leave the fields half updated.
+            ' passed on to the caller, so a failed read can leave the fields half updated.
             If r Is Nothing Then r = Rows(0)
             NUMERO_ = NNInt32(r("NUMERO"))
             CODIGO_ = NNString(r("CODIGO"))
@@ -43,6 +43,7 @@ Public Class DETRETDINAMICAS
             COMPRO_ = NNString(r("COMPRO"))
             IMPRIM_ = NNInt16(r("IMPRIM"))
         Catch m As Exception
+            Throw
         End Try
     End Sub
     'CUstomizada Por Tablas

@@ -35,7 +35,7 @@ Public Class DETRETENCIONES
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With no row given, the first row is read and returned through ByRef. If the table is
-            ' empty the Catch swallows the error, and every field keeps its prior value.
+            ' empty the Catch passes it on to the caller, and every field keeps its prior value.
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r("NUMINT"))
             ASIENT_ = NNInt32(r("ASIENT"))
@@ -46,6 +46,7 @@ Public Class DETRETENCIONES
             OBSERV_ = NNString(r("OBSERV"))
             NUMERO_ = NNString(r("NUMERO"))
         Catch m As Exception
+            Throw
         End Try
     End Sub
     'CUstomizada Por Tablas

@@ -40,8 +40,8 @@ Public Class DETRETMOV
     End Sub
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors, such as an empty table, are swallowed; fields read before the failing column
-        ' keep their new values.
+        ' Errors, such as an empty table, are passed on to the caller; fields read before the
+        ' failing column keep their new values.
         Try
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r.Item("NUMINT"))
@@ -54,6 +54,7 @@ Public Class DETRETMOV
             IMPRIM_ = NNInt16(r.Item("IMPRIM"))
 
         Catch ex As Exception
+            Throw
         End Try
 
 

@@ -35,7 +35,7 @@ Public Class DETTIPOSLAYOUT
 
         Try
             ' Without r, reads Rows(0); on an empty table that throws before any assignment, the
-            ' exception is caught and every field keeps its previous value.
+            ' exception is passed on to the caller and every field keeps its previous value.
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r.Item("NUMINT"))
             TIPLAY_ = NNInt16(r.Item("TIPLAY"))
@@ -44,6 +44,7 @@ Public Class DETTIPOSLAYOUT
             LABEL_ = NNString(r.Item("LABEL"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)

@@ -34,8 +34,8 @@ Public Class DET_COLECTOR
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
         Try
-            ' Any failure, such as a missing column, is swallowed; fields read before it keep
-            ' their new values.
+            ' Any failure, such as a missing column, is passed on to the caller; fields read
+            ' before it keep their new values.
             If r Is Nothing Then r = Rows(0)
             COLECT_ = NNInt32(r.Item("COLECT"))
             NUMERO_ = NNInt32(r.Item("NUMERO"))
@@ -45,6 +45,7 @@ Public Class DET_COLECTOR
             DEPOSI_ = NNInt16(r.Item("DEPOSI"))
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

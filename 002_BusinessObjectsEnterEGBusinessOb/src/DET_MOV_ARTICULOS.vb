@@ -40,6 +40,7 @@ Public Class DET_MOV_ARTICULOS
             CTRCOM_ = (NNInt32(r.Item("CTRCOM")))
             TRANID_ = NNInt32(r.Item("TRANID"))
         Catch ex As Exception
+            Throw
         End Try
 
 

@@ -47,8 +47,8 @@ Public Class DET_PRESUPUESTOS_X_TAREAS
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
         Try
-            ' An empty table makes Rows(0) throw before any assignment; the exception is caught
-            ' and all fields stay unchanged.
+            ' An empty table makes Rows(0) throw before any assignment; the exception is passed
+            ' on to the caller and all fields stay unchanged.
             If r Is Nothing Then r = Rows(0)
             NUMERO_ = NNInt32(r.Item("NUMERO"))
             PRESUP_ = NNInt32(r.Item("PRESUP"))
@@ -62,6 +62,7 @@ Public Class DET_PRESUPUESTOS_X_TAREAS
             DIM_ = NNDouble(r.Item("DIM"))
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

@@ -35,8 +35,8 @@ Public Class DET_PRE_X_MAT
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
         Try
-            ' An error partway, such as a missing column, is swallowed; fields assigned before it
-            ' keep their new values and the rest keep old ones.
+            ' An error partway, such as a missing column, is passed on to the caller; fields
+            ' assigned before it keep their new values and the rest keep old ones.
             If r Is Nothing Then r = Rows(0)
             NUMERO_ = NNInt32(r.Item("NUMERO"))
             MATERI_ = NNString(r.Item("MATERI"))
@@ -47,6 +47,7 @@ Public Class DET_PRE_X_MAT
             CANTID_ = NNDecimal(r.Item("CANTID"))
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

@@ -38,6 +38,7 @@ Public Class DET_TAREAS
             MATERI_ = NNString(r.Item("MATERI"))
             CANTID_ = NNDecimal(r.Item("CANTID"))
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

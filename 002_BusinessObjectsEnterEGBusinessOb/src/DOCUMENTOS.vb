@@ -25,7 +25,8 @@ Public Class DOCUMENTOS
         Try
             If r Is Nothing Then
                 ' Because r is ByRef, a caller passing Nothing gets row 0 back. An empty table
-                ' throws here, and the Catch leaves every field unchanged.
+                ' throws here, and the Catch passes the error on and leaves every field
+                ' unchanged.
                 r = Rows.Item(0)
             End If
 
@@ -33,7 +34,7 @@ Public Class DOCUMENTOS
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 

@@ -50,8 +50,8 @@ Public Class CHEQUESPRO
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             ' With r omitted, the first row is read and, because r is ByRef, the caller's variable
-            ' is set to that row. On an empty table Rows(0) throws, and the catch below leaves
-            ' every field as it was.
+            ' is set to that row. On an empty table Rows(0) throws, and the catch below passes the
+            ' error on and leaves every field as it was.
             If r Is Nothing Then r = Me.Rows(0)
             Me.CHEQUE_ = FuncionesComunes.NNInt16(r("CHEQUE"))
             Me.NUMERO_ = FuncionesComunes.NNInt32(r("NUMERO"))
@@ -62,12 +62,13 @@ Public Class CHEQUESPRO
             Me.NOALAO_ = FuncionesComunes.NNInt16(r("NOALAO"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
     ''' <summary>
     ''' Column names here must match the strings used in SetTable and SetProperty. A mismatch makes
-    ''' SetTable throw, and SetProperty then stops copying at that column.
+    ''' SetTable throw, and SetProperty then stops copying at that column and throws.
     ''' </summary>
     Sub New(Optional ByRef ENr As Entorno = Nothing)
         MyBase.New(ENr)
@@ -139,6 +140,7 @@ Public Class CHKCALIDAD
             Me.DESCRI_ = FuncionesComunes.NNString(r("DESCRI"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -205,6 +207,7 @@ Public Class CHKRECEPCION
             Me.DESCRI_ = FuncionesComunes.NNString(r("DESCRI"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -264,6 +267,7 @@ Public Class CHOFERES
             Me.NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -319,6 +323,7 @@ Public Class CHOXTRA
             Me.NUMCHO_ = FuncionesComunes.NNInt16(r("NUMCHO"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -383,6 +388,7 @@ Public Class CODBANCOS
             Me.CONTRA_ = FuncionesComunes.NNInt16(r("CONTRA"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -447,6 +453,7 @@ Public Class CODIGOS_CASH
             Me.NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -497,6 +504,7 @@ Public Class CODIGOS_RETENCIONES
             Me.DESCRI_ = FuncionesComunes.NNString(r("DESCRI"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -566,6 +574,7 @@ Public Class COLECTOR_DE_STOCK
             Me.DIFERE_ = FuncionesComunes.NNDecimal(r("DIFERE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

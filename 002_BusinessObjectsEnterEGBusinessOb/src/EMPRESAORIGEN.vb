@@ -19,8 +19,8 @@ Public Class EMPRESAORIGEN
     End Sub
 
     ''' <summary>
-    ''' Reads the given row, or row 0 when none is passed. Errors are caught silently, so fields
-    ''' read before a failure keep their new values.
+    ''' Reads the given row, or row 0 when none is passed. Errors are passed on to the caller,
+    ''' and fields read before a failure keep their new values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -32,7 +32,7 @@ Public Class EMPRESAORIGEN
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 

@@ -20,8 +20,8 @@ Public Class ESTADOSCHEQUES
     End Sub
 
     ''' <summary>
-    ''' Any exception, such as a missing row or column, ends the read silently. NUMERO_ may be set
-    ''' while NOMBRE_ keeps its old value.
+    ''' Any exception, such as a missing row or column, ends the read and reaches the caller.
+    ''' NUMERO_ may be set while NOMBRE_ keeps its old value.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -33,7 +33,7 @@ Public Class ESTADOSCHEQUES
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 

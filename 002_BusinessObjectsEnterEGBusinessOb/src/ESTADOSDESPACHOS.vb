@@ -34,7 +34,7 @@ Public Class ESTADOSDESPACHOS
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 

@@ -19,8 +19,7 @@ Public Class ESTADOSNOCON
     End Sub
 
     ''' <summary>
-    ''' Errors inside are swallowed, including an empty table, so a failed read looks the same as a
-    ''' successful one to the caller.
+    ''' Errors inside, including an empty table, are passed on to the caller.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -32,7 +31,7 @@ Public Class ESTADOSNOCON
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 

@@ -33,7 +33,7 @@ Public Class ESTADOSOR
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 

@@ -26,13 +26,13 @@ Public Class ESTADOSPROYECTOS
                 r = Rows.Item(0)
             End If
 
-            ' If reading NOMBRE fails, NUMERO_ is already updated, and the Catch hides the
-            ' failure.
+            ' If reading NOMBRE fails, NUMERO_ is already updated, and the Catch passes it
+            ' on to the caller.
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
 
         Catch exSet As Exception
-
+            Throw
         End Try
 
 

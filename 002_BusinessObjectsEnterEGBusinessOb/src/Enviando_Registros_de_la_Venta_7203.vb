@@ -49,7 +49,7 @@ Public Class INTERNACIONAL
             PAIS_ = FuncionesComunes.NNInt16(r("PAIS"))
             VALOR_ = FuncionesComunes.NNString(r("VALOR"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -131,7 +131,7 @@ Public Class ITEMS
             CODIGO_ = FuncionesComunes.NNInt16(r("CODIGO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -192,7 +192,7 @@ Public Class LETRAS
             RECIBE_ = FuncionesComunes.NNInt16(r("RECIBE"))
             LETRA_ = FuncionesComunes.NNString(r("LETRA"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -270,7 +270,7 @@ Public Class LISTAPRECIOS
             DIAVEN_ = FuncionesComunes.NNInt32(r("DIAVEN"))
             FACSUB_ = FuncionesComunes.NNInt16(r("FACSUB"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -345,7 +345,7 @@ Public Class LOCALIDADES
             PROVIN_ = FuncionesComunes.NNInt16(r("PROVIN"))
             PAIS_ = FuncionesComunes.NNInt16(r("PAIS"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -437,7 +437,7 @@ Public Class LOGS
             WINUSE_ = FuncionesComunes.NNString(r("WINUSE"))
             WINNET_ = FuncionesComunes.NNString(r("WINNET"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -539,7 +539,7 @@ Public Class MAQUINAS
             MODELO_ = FuncionesComunes.NNInt16(r("MODELO"))
             TIPO_ = FuncionesComunes.NNInt16(r("TIPO"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -598,7 +598,7 @@ Public Class MARCA
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 
@@ -664,7 +664,7 @@ Public Class MATERIALES
             FECHA_ = FuncionesComunes.NNDateTime(r("FECHA"))
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub 'SetProperty
 

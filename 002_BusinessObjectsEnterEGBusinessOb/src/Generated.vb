@@ -55,9 +55,9 @@ Public Class TARJETAS
     End Sub
 
     Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' If the table has no rows, Rows(0) throws and the Catch leaves every field as it was.
-        ' If a later column throws, the fields already read keep their new values and the rest
-        ' keep their old ones.
+        ' If the table has no rows, Rows(0) throws and the Catch passes the error on and
+        ' leaves every field as it was. If a later column throws, the fields already read keep
+        ' their new values and the rest keep their old ones.
         Try
 
 
@@ -182,6 +182,7 @@ Public Class TECNICOSOR
             CLAVE_ = NNString(r.Item("CLAVE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -250,6 +251,7 @@ Public Class TEMAS
             NOMBRE_ = NNString(r.Item("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -335,6 +337,7 @@ Public Class TERCERIZACIONESOR
             OBSERV_ = NNString(r.Item("OBSERV"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -415,6 +418,7 @@ Public Class TIPMON
             NOMBRE_ = NNString(r.Item("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -477,6 +481,7 @@ Public Class TIPOASIENTOS
             NOMBRE_ = NNString(r.Item("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -562,6 +567,7 @@ Public Class TIPOCHEQUERAS
             XMLLAY_ = NNString(r.Item("XMLLAY"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -641,6 +647,7 @@ Public Class TIPOCOM
             NOMBRE_ = NNString(r.Item("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -703,6 +710,7 @@ Public Class TIPOCUEBANCO
             NOMBRE_ = NNString(r.Item("NOMBRE"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -771,6 +779,7 @@ Public Class TIPOCUENTA
             CUENTA_ = NNString(r.Item("CUENTA"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

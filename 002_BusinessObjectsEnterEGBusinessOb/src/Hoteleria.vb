@@ -45,9 +45,9 @@ Public Class ESTADOSRMA
     ''' variable gets it back pointing at Rows(0).
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Any failure is swallowed. On an empty table Rows(0) throws and the fields keep their
-        ' old values. If one column read fails, the fields read before it are already updated
-        ' and the rest are not.
+        ' Any failure is passed on to the caller. On an empty table Rows(0) throws and the
+        ' fields keep their old values. If one column read fails, the fields read before it
+        ' are already updated and the rest are not.
         Try
             If r Is Nothing Then r = Rows(0)
 
@@ -56,6 +56,7 @@ Public Class ESTADOSRMA
             COMPRO_ = FuncionesComunes.NNString(r("COMPRO"))
             DEPOSI_ = FuncionesComunes.NNInt16(r("DEPOSI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -69,7 +70,7 @@ Public Class ESTADOSRMA
         TableName = "ESTADOSRMA"
 
         ' Column names here must match the ones used in SetTable and SetProperty. A mismatch
-        ' throws in SetTable but is silently skipped in SetProperty.
+        ' throws in SetTable and in SetProperty.
         Columns.Add("NUMERO", Type.GetType("System.Int16"))
         Columns.Item("NUMERO").AllowDBNull = False
 
@@ -137,6 +138,7 @@ Public Class ESTADOSRMAPRO
             COMPRO_ = FuncionesComunes.NNString(r("COMPRO"))
             DEPOSI_ = FuncionesComunes.NNInt16(r("DEPOSI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -202,8 +204,8 @@ Public Class ESTADOS_PLANES_PRO
     End Sub
 
     ''' <summary>
-    ''' As in ESTADOSRMA, every error is swallowed, including an empty table, and the fields may
-    ''' be left partly updated.
+    ''' As in ESTADOSRMA, every error is passed on to the caller, including an empty table, and
+    ''' the fields may be left partly updated.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -212,6 +214,7 @@ Public Class ESTADOS_PLANES_PRO
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -267,6 +270,7 @@ Public Class ESTADOS_PRE
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -322,6 +326,7 @@ Public Class ESTADOS_PROYECTOS
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -377,6 +382,7 @@ Public Class ESTADOS_RELACIONES
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -435,6 +441,7 @@ Public Class ESTADOS_TAR
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -491,6 +498,7 @@ Public Class ESTADOS_TRAN
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -566,8 +574,9 @@ Public Class ESTILOIMPRESION
     End Sub
 
     ''' <summary>
-    ''' Same swallowed-error rule as the other tables. On the first failed read, every later
-    ''' field, for example the four margins, keeps its previous value.
+    ''' Same rule as the other tables: errors are passed on to the caller. On the first
+    ''' failed read, every later field, for example the four margins, keeps its previous
+    ''' value.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -585,6 +594,7 @@ Public Class ESTILOIMPRESION
             HBOTTO_ = FuncionesComunes.NNSingle(r("HBOTTO"))
             GENRET_ = FuncionesComunes.NNInt16(r("GENRET"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -688,6 +698,7 @@ Public Class FALLAS
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -746,6 +757,7 @@ Public Class FORPAGOS
             NUMERO_ = FuncionesComunes.NNInt16(r("NUMERO"))
             NOMBRE_ = FuncionesComunes.NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

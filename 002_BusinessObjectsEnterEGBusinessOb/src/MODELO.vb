@@ -24,8 +24,8 @@ Public Class MODELO
     End Sub
     '
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors are swallowed: on an empty table Rows(0) throws and no field changes; a later
-        ' failure leaves earlier fields already copied.
+        ' Errors are passed on to the caller: on an empty table Rows(0) throws and no field
+        ' changes; a later failure leaves earlier fields already copied.
         Try
             If r Is Nothing Then
                 r = Rows(0)
@@ -34,7 +34,7 @@ Public Class MODELO
             MARCA_ = NNInt32(r("MARCA"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

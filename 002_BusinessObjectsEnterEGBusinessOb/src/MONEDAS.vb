@@ -23,8 +23,8 @@ Public Class MONEDAS
     End Sub
     '
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' As in the other tables, errors are swallowed and fields from the failing line on keep
-        ' their earlier values.
+        ' As in the other tables, errors are passed on to the caller and fields from the
+        ' failing line on keep their earlier values.
         Try
             If r Is Nothing Then
                 r = Rows(0)
@@ -33,7 +33,7 @@ Public Class MONEDAS
             NOMBRE_ = NNString(r("NOMBRE"))
             SIMBOL_ = NNString(r("SIMBOL"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

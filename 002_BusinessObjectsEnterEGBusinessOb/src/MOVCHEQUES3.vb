@@ -31,7 +31,8 @@ Public Class MOVCHEQUES3
     End Sub
     '
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors are swallowed; fields from the failing line on keep their earlier values.
+        ' Errors are passed on to the caller; fields from the failing line on keep their
+        ' earlier values.
         Try
             If r Is Nothing Then
                 r = Rows(0)
@@ -43,7 +44,7 @@ Public Class MOVCHEQUES3
             ESTADO_ = NNInt16(r("ESTADO"))
             CAJA_ = NNInt32(r("CAJA"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

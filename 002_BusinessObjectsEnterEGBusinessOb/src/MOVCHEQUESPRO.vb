@@ -33,7 +33,8 @@ Public Class MOVCHEQUESPRO
     End Sub
     '
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors are swallowed; fields from the failing line on keep their earlier values.
+        ' Errors are passed on to the caller; fields from the failing line on keep their
+        ' earlier values.
         Try
             If r Is Nothing Then
                 r = Rows(0)
@@ -46,7 +47,7 @@ Public Class MOVCHEQUESPRO
             ESTADO_ = NNInt16(r("ESTADO"))
             CAJA_ = NNInt32(r("CAJA"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)

@@ -34,8 +34,8 @@ Public Class MOVCUPONES
 
     End Sub
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Any failure, such as an empty table, stops loading without error. Fields read before
-        ' it are updated and the rest keep their old values.
+        ' Any failure, such as an empty table, stops loading and reaches the caller. Fields
+        ' read before it are updated and the rest keep their old values.
         Try
             ' r is ByRef, so a caller that passed Nothing gets Rows(0) back in its variable.
             If r Is Nothing Then r = Rows(0)
@@ -46,6 +46,7 @@ Public Class MOVCUPONES
             FECHA_ = NNDateTime(r("FECHA"))
             CAJA_ = NNInt32(r("CAJA"))
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

@@ -28,7 +28,8 @@ Public Class MOVESTADOSDES
 
     End Sub
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors here are swallowed, so a partial read leaves later fields unchanged.
+        ' Errors here are passed on to the caller, so a partial read leaves later
+        ' fields unchanged.
         Try
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r("NUMINT"))
@@ -37,6 +38,7 @@ Public Class MOVESTADOSDES
             ESTADO_ = NNInt16(r("ESTADO"))
             OBSERV_ = NNString(r("OBSERV"))
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

@@ -92,8 +92,8 @@ Public Class MOVNOCONTABLES
 
     End Sub
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Any exception ends loading silently. Fields already read keep their new values and
-        ' the rest keep their previous ones.
+        ' Any exception ends loading and reaches the caller. Fields already read keep their
+        ' new values and the rest keep their previous ones.
         Try
             ' r is ByRef, so passing Nothing hands Rows(0) back to the caller.
             If r Is Nothing Then r = Rows(0)
@@ -132,6 +132,7 @@ Public Class MOVNOCONTABLES
             NRODES_ = NNString(r("NRODES"))
             IMPINT_ = NNDecimal(r("IMPINT"))
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

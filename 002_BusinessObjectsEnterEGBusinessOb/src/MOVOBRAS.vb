@@ -24,13 +24,15 @@ Public Class MOVOBRAS
 
     End Sub
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors are swallowed, so an empty table leaves all three fields unchanged.
+        ' Errors are passed on to the caller, so an empty table leaves all three
+        ' fields unchanged.
         Try
             If r Is Nothing Then r = Rows(0)
             NUMINT_ = NNInt32(r("NUMINT"))
             NUMMOV_ = NNInt32(r("NUMMOV"))
             NUMOBR_ = NNInt32(r("NUMOBR"))
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

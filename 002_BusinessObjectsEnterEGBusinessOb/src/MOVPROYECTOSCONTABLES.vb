@@ -22,12 +22,14 @@ Public Class MOVPROYECTOSCONTABLES
 
     End Sub
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Errors are swallowed, so a failed read leaves the previous values in place.
+        ' Errors are passed on to the caller, so a failed read leaves the previous
+        ' values in place.
         Try
             If r Is Nothing Then r = Rows(0)
             PROYEC_ = NNInt32(r("PROYEC"))
             ASIENT_ = NNInt32(r("ASIENT"))
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

@@ -24,12 +24,14 @@ Public Class MOVPROYECTOSNOCONTABLES
         Try
             If r Is Nothing Then
                 ' r is ByRef, so a caller passing Nothing gets Rows(0) back. With no rows this
-                ' throws; the exception is caught and the fields keep their values.
+                ' throws; the exception is passed on to the caller and the fields keep their
+                ' values.
                 r = Rows(0)
             End If
             PROYEC_ = FuncionesComunes.NNInt32(r.Item("PROYEC"))
             NOCONT_ = FuncionesComunes.NNInt32(r.Item("NOCONT"))
         Catch ex As Exception
+            Throw
             ' error
         End Try
     End Sub

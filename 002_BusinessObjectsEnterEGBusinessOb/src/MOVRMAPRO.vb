@@ -39,7 +39,8 @@ Public Class MOVRMAPRO
 
             If r Is Nothing Then
                 ' r is ByRef, so Nothing comes back to the caller as Rows(0). A failure on any
-                ' column is swallowed, and fields read before it keep their new values.
+                ' column is passed on to the caller, and fields read before it keep their new
+                ' values.
                 r = Rows(0)
             End If
             NUMERO_ = FuncionesComunes.NNInt32(r.Item("NUMERO"))
@@ -50,6 +51,7 @@ Public Class MOVRMAPRO
             NOCONT_ = FuncionesComunes.NNInt32(r.Item("NOCONT"))
             OBSERV_ = FuncionesComunes.NNString(r.Item("OBSERV"))
         Catch ex As Exception
+            Throw
             ' error
         End Try
     End Sub

@@ -25,12 +25,13 @@ Public Class MOVSERIALESART
         Try
             If r Is Nothing Then
                 ' r is ByRef, so a caller passing Nothing gets Rows(0) back. With no rows the
-                ' exception is caught and the fields keep their values.
+                ' exception is passed on to the caller and the fields keep their values.
                 r = Rows(0)
             End If
             MOVART_ = FuncionesComunes.NNInt32(r.Item("MOVART"))
             NROSER_ = FuncionesComunes.NNInt32(r.Item("NROSER"))
         Catch ex As Exception
+            Throw
             ' error
         End Try
     End Sub

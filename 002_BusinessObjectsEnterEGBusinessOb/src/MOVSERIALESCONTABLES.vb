@@ -26,14 +26,15 @@ Public Class MOVSERIALESCONTABLES
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             If r Is Nothing Then
-                ' r is ByRef, so Nothing comes back as Rows(0). A swallowed failure can leave
-                ' ASIENT_ updated and the later fields stale.
+                ' r is ByRef, so Nothing comes back as Rows(0). A failure, passed on to the
+                ' caller, can leave ASIENT_ updated and the later fields stale.
                 r = Rows(0)
             End If
             ASIENT_ = FuncionesComunes.NNInt32(r.Item("ASIENT"))
             REGLON_ = FuncionesComunes.NNInt16(r.Item("REGLON"))
             NROSER_ = FuncionesComunes.NNInt32(r.Item("NROSER"))
         Catch ex As Exception
+            Throw
             ' error
         End Try
     End Sub

@@ -25,12 +25,13 @@ Public Class MOVSERIALESNOCON
         Try
             If r Is Nothing Then
                 ' r is ByRef, so Nothing comes back as Rows(0). With no rows the exception is
-                ' caught and the fields keep their values.
+                ' passed on to the caller and the fields keep their values.
                 r = Rows(0)
             End If
             NOCONT_ = FuncionesComunes.NNInt32(r.Item("NOCONT"))
             NROSER_ = FuncionesComunes.NNInt32(r.Item("NROSER"))
         Catch ex As Exception
+            Throw
             ' error
         End Try
     End Sub

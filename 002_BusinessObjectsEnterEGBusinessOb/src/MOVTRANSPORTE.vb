@@ -37,8 +37,8 @@ Public Class MOVTRANSPORTE
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
             If r Is Nothing Then
-                ' r is ByRef, so Nothing comes back as Rows(0). A swallowed failure leaves later
-                ' fields holding their old values.
+                ' r is ByRef, so Nothing comes back as Rows(0). A failure, passed on to the
+                ' caller, leaves later fields holding their old values.
                 r = Rows(0)
             End If
             NUMINT_ = FuncionesComunes.NNInt32(r.Item("NUMINT"))
@@ -49,6 +49,7 @@ Public Class MOVTRANSPORTE
             HORCAR_ = FuncionesComunes.NNDateTime(r.Item("HORCAR"))
 
         Catch ex As Exception
+            Throw
             ' error
         End Try
     End Sub

@@ -26,13 +26,14 @@ Public Class MOVVENTAS
         Try
             If r Is Nothing Then
                 ' r is ByRef, so Nothing comes back as Rows(0). With no rows the exception is
-                ' caught and the fields keep their values.
+                ' passed on to the caller and the fields keep their values.
                 r = Rows(0)
             End If
             ASIENT_ = FuncionesComunes.NNInt32(r.Item("ASIENT"))
             VENDED_ = FuncionesComunes.NNInt16(r.Item("VENDED"))
 
         Catch ex As Exception
+            Throw
             ' error
         End Try
     End Sub

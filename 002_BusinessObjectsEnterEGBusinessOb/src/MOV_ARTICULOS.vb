@@ -37,7 +37,8 @@ Public Class MOV_ARTICULOS : Inherits Tabla
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed, so a missing row leaves every field unchanged.
+    ''' Exceptions are passed on to the caller, so a missing row leaves every
+    ''' field unchanged.
     ''' </summary>
     Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
@@ -56,6 +57,7 @@ Public Class MOV_ARTICULOS : Inherits Tabla
             INTDEP_ = NNInt32(r("INTDEP"))
             NRODEP_ = NNInt16(r("NRODEP"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

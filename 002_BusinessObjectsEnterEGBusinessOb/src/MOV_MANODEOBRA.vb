@@ -44,8 +44,8 @@ Public Class MOV_MANODEOBRA : Inherits Tabla
 
     ''' <summary>
     ''' Because r is ByRef, a caller passing a variable that holds Nothing gets it back pointing at
-    ''' Rows(0). Exceptions are swallowed, so a failed read leaves stale values in the fields after
-    ''' it.
+    ''' Rows(0). Exceptions are passed on to the caller, so a failed read leaves stale values in
+    ''' the fields after it.
     ''' </summary>
     Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
@@ -65,6 +65,7 @@ Public Class MOV_MANODEOBRA : Inherits Tabla
             ASIENT_ = NNInt32(r("ASIENT"))
             MONTO_ = NNDecimal(r("MONTO"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -38,8 +38,8 @@ Public Class MOV_MATERIALES : Inherits Tabla
     End Sub
 
     ''' <summary>
-    ''' Exceptions are swallowed. With no rows and no argument, the fields keep whatever they held
-    ''' before.
+    ''' Exceptions are passed on to the caller. With no rows and no argument, the fields keep
+    ''' whatever they held before.
     ''' </summary>
     Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
@@ -57,6 +57,7 @@ Public Class MOV_MATERIALES : Inherits Tabla
             PRESUP_ = NNInt32(r("PRESUP"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

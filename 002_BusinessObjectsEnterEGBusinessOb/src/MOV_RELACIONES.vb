@@ -48,8 +48,8 @@ Public Class MOV_RELACIONES : Inherits Tabla
     End Sub
 
     ''' <summary>
-    ''' Fields are read in column order and exceptions are swallowed. If HORVEN fails, NUMERO
-    ''' through FECVEN are updated and the rest keep their previous values.
+    ''' Fields are read in column order and exceptions are passed on to the caller. If HORVEN
+    ''' fails, NUMERO through FECVEN are updated and the rest keep their previous values.
     ''' </summary>
     Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
@@ -71,6 +71,7 @@ Public Class MOV_RELACIONES : Inherits Tabla
             FECREA_ = NNDateTime(r("FECREA"))
             HORREA_ = NNDateTime(r("HORREA"))
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub

@@ -29,6 +29,7 @@ Public Class NOCONXCON : Inherits Tabla
             NUMNCO_ = NNInt32(r("NUMNCO"))
             NUMCON_ = NNInt32(r("NUMCON"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

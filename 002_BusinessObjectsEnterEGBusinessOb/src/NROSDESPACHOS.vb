@@ -31,8 +31,8 @@ Public Class NROSDESPACHOS : Inherits Tabla
     End Sub
 
     ''' <summary>
-    ''' Errors are swallowed. With no argument and no rows the fields keep their old values. If a
-    ''' column fails part way, the fields read before it stay updated.
+    ''' Errors are passed on to the caller. With no argument and no rows the fields keep their
+    ''' old values. If a column fails part way, the fields read before it stay updated.
     ''' </summary>
     Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
 
@@ -46,6 +46,7 @@ Public Class NROSDESPACHOS : Inherits Tabla
             CANTID_ = NNInt32(r("CANTID"))
             DEPOSI_ = NNInt16(r("DEPOSI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

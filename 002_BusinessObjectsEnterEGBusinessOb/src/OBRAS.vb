@@ -53,6 +53,7 @@ Public Class OBRAS
             KILOME_ = NNDecimal(r("KILOME"))
             COSTO_ = NNDecimal(r("COSTO"))
         Catch expr As Exception
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)

@@ -26,6 +26,7 @@ Public Class PAISES
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch expr As Exception
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)

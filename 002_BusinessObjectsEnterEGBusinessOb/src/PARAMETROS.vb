@@ -60,8 +60,9 @@ Public Class PARAMETROS
 
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
 
-        ' Any exception, such as an empty table or a missing column, is swallowed. Fields read
-        ' before the failing column keep their new values and the rest keep their old ones.
+        ' Any exception, such as an empty table or a missing column, is passed on to the
+        ' caller. Fields read before the failing column keep their new values and the rest
+        ' keep their old ones.
         Try
             ' With no row given, the first row is read. Because r is ByRef, that row is handed
             ' back to the caller.
@@ -83,7 +84,7 @@ Public Class PARAMETROS
             MEMO2_ = NNString(r("MEMO2"))
             CONFIG_ = NNString(r("CONFIG"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

@@ -31,8 +31,8 @@ Public Class PERFILES
 
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
 
-        ' Errors are swallowed, including an empty table when r is omitted, and the fields may be
-        ' left partly or wholly unchanged.
+        ' Errors are passed on to the caller, including an empty table when r is omitted, and the
+        ' fields may be left partly or wholly unchanged.
         Try
             If r Is Nothing Then
                 r = Rows(0)
@@ -40,7 +40,7 @@ Public Class PERFILES
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

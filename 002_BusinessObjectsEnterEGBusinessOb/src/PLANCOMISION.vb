@@ -48,8 +48,8 @@ Public Class PLANCOMISION
 
     Public Overrides Sub SetProperty(Optional ByRef r As System.Data.DataRow = Nothing)
 
-        ' Failures are swallowed. For example, a row lacking PRIORI updates NUMERO_ through
-        ' LISPRE_ but leaves PRIORI_ and TIPPRO_ with their old values.
+        ' Failures are passed on to the caller. For example, a row lacking PRIORI updates
+        ' NUMERO_ through LISPRE_ but leaves PRIORI_ and TIPPRO_ with their old values.
         Try
             If r Is Nothing Then
                 r = Rows(0)
@@ -65,7 +65,7 @@ Public Class PLANCOMISION
             PRIORI_ = NNInt16(r("PRIORI"))
             TIPPRO_ = NNInt16(r("TIPPRO"))
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

@@ -42,8 +42,8 @@ Public Class PROFESIONALES
 
     ''' <summary>
     ''' With no row given it reads Rows(0), and because r is ByRef it hands that row back to the
-    ''' caller. Errors, such as an empty table, are swallowed and can leave the fields partly
-    ''' updated.
+    ''' caller. Errors, such as an empty table, are passed on to the caller and can leave the
+    ''' fields partly updated.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -59,7 +59,7 @@ Public Class PROFESIONALES
             MATRIC_ = NNString(r("MATRIC"))
             LOCALI_ = NNInt32(r("LOCALI"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

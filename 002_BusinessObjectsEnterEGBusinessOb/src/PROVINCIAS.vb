@@ -28,7 +28,7 @@ Public Class PROVINCIAS
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

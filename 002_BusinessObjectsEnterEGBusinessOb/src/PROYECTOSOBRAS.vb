@@ -48,8 +48,8 @@ Public Class PROYECTOSOBRAS
     End Sub
 
     ''' <summary>
-    ''' Reads Rows(0) when no row is passed and returns it through r. Any exception is swallowed,
-    ''' which can leave the fields partly updated.
+    ''' Reads Rows(0) when no row is passed and returns it through r. Any exception is passed on
+    ''' to the caller, which can leave the fields partly updated.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -69,7 +69,7 @@ Public Class PROYECTOSOBRAS
             NOMBRE_ = NNString(r("NOMBRE"))
             CENCOS_ = NNInt16(r("CENCOS"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

@@ -40,13 +40,14 @@ Public Class ASIGNACION_MANODEOBRA
             If r Is Nothing Then
                 ' With no row given, the first table row is used. Because r is ByRef, the
                 ' caller's variable is left pointing at that row. An empty table makes Rows(0)
-                ' throw, and the empty Catch swallows it, so every field keeps its old value.
+                ' throw, and the Catch passes it on to the caller, so every field keeps its
+                ' old value.
                 r = Rows(0)
             End If
 
             ' Fields are read in order. If one read fails, the fields above it already hold
             ' the new row's values, the ones below keep their old values, and the caller gets
-            ' no error.
+            ' the error.
             NUMERO_ = NNInt16(r("NUMERO"))
             PROVEE_ = NNInt32(r("PROVEE"))
             OBSERV_ = NNString(r("OBSERV"))
@@ -55,6 +56,7 @@ Public Class ASIGNACION_MANODEOBRA
             NUMASI_ = NNInt32(r("NUMASI"))
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

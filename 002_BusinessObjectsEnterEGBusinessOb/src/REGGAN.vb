@@ -33,8 +33,8 @@ Public Class REGGAN
     End Sub
 
     ''' <summary>
-    ''' Reads Rows(0) when r is Nothing and returns it through r. Errors are swallowed, which can
-    ''' leave the fields partly updated.
+    ''' Reads Rows(0) when r is Nothing and returns it through r. Errors are passed on to the
+    ''' caller, which can leave the fields partly updated.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -47,7 +47,7 @@ Public Class REGGAN
             FIJO_ = NNDecimal(r("FIJO"))
             ESCALA_ = NNInt16(r("ESCALA"))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

@@ -35,7 +35,8 @@ Public Class REGIVA
 
     ''' <summary>
     ''' With no row given, reads Rows(0) and returns it through ByRef. Errors such as an empty
-    ''' table are swallowed, and fields after the failing one keep their old values.
+    ''' table are passed on to the caller, and fields after the failing one keep their old
+    ''' values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -46,6 +47,7 @@ Public Class REGIVA
             CODABR_ = NNString(r("CODABR"))
             IDENTI_ = NNInt16(r("IDENTI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -25,8 +25,8 @@ Public Class REGLASCOMPRO
         Rows.Add(NewDataRow)
     End Sub
     ''' <summary>
-    ''' With no row given, uses Rows(0) and returns it through ByRef. A failure stops the copy
-    ''' silently and keeps the older field values.
+    ''' With no row given, uses Rows(0) and returns it through ByRef. A failure stops the
+    ''' copy, reaches the caller and keeps the older field values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -36,6 +36,7 @@ Public Class REGLASCOMPRO
             CUACOM_ = NNString(r("CUACOM"))
             CTACTE_ = NNInt32(r("CTACTE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -23,7 +23,7 @@ Public Class RESPONSABLES_RELACIONES
     End Sub
 
     ''' <summary>
-    ''' With no row given, uses Rows(0). An empty table throws inside and is silently ignored.
+    ''' With no row given, uses Rows(0). An empty table throws to the caller.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -31,6 +31,7 @@ Public Class RESPONSABLES_RELACIONES
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

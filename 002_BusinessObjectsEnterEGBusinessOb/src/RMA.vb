@@ -50,8 +50,8 @@ Public Class RMA
 
     ''' <summary>
     ''' With no row given, uses Rows(0) and returns it through ByRef. Any failure, such as an
-    ''' empty table or a missing column, ends the copy silently, so fields read after it keep
-    ''' their old values.
+    ''' empty table or a missing column, ends the copy and reaches the caller, so fields read
+    ''' after it keep their old values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -70,6 +70,7 @@ Public Class RMA
             NOCVTA_ = NNInt32(r("NOCVTA"))
             FECANU_ = NNDateTime(r("FECANU"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

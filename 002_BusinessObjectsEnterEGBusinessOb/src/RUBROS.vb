@@ -25,8 +25,8 @@ Public Class RUBROS
     End Sub
 
     ''' <summary>
-    ''' With no row given, uses Rows(0). Failures are swallowed and leave the later fields
-    ''' unchanged.
+    ''' With no row given, uses Rows(0). Failures are passed on to the caller and leave
+    ''' the later fields unchanged.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -35,6 +35,7 @@ Public Class RUBROS
             NOMBRE_ = NNString(r("NOMBRE"))
             CODART_ = NNString(r("CODART"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -31,7 +31,8 @@ Public Class RUBROS_ART
     End Sub
 
     ''' <summary>
-    ''' With no row given, uses Rows(0) and returns it through ByRef. Errors are swallowed.
+    ''' With no row given, uses Rows(0) and returns it through ByRef. Errors are passed on
+    ''' to the caller.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -41,6 +42,7 @@ Public Class RUBROS_ART
             MUEHIS_ = NNInt16(r("MUEHIS"))
             UNINEG_ = NNInt16(r("UNINEG"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -31,6 +31,7 @@ Public Class SECTORES
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

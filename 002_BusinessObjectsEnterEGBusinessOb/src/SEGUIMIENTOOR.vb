@@ -35,8 +35,8 @@ Public Class SEGUIMIENTOOR
     End Sub
 
     ''' <summary>
-    ''' With no row given, uses Rows(0) and returns it through ByRef. Errors are swallowed,
-    ''' leaving the later fields unchanged.
+    ''' With no row given, uses Rows(0) and returns it through ByRef. Errors are passed on
+    ''' to the caller, leaving the later fields unchanged.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -48,6 +48,7 @@ Public Class SEGUIMIENTOOR
             USUARI_ = NNInt16(r("USUARI"))
             DESCRI_ = NNString(r("DESCRI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

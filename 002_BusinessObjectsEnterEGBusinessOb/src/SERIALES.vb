@@ -30,7 +30,7 @@ Public Class SERIALES
 
     ''' <summary>
     ''' When r is omitted, Rows(0) is used. Any exception, including one from an empty table, is
-    ''' swallowed, and the fields after the failing read keep their old values.
+    ''' passed on to the caller, and the fields after the failing read keep their old values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -44,6 +44,7 @@ Public Class SERIALES
             GTACOM_ = NNInt16(r("GTACOM"))
             GTAVTA_ = NNInt16(r("GTAVTA"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -30,8 +30,8 @@ Public Class STOCK_DE_MATERIALES
     End Sub
 
     ''' <summary>
-    ''' With no row passed, Rows(0) is read. On an empty table the exception is swallowed and the
-    ''' fields keep their previous values.
+    ''' With no row passed, Rows(0) is read. On an empty table the exception is passed on to the
+    ''' caller and the fields keep their previous values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -45,6 +45,7 @@ Public Class STOCK_DE_MATERIALES
             OBSERV_ = NNString(r("OBSERV"))
             NUMASI_ = NNInt32(r("NUMASI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -26,7 +26,7 @@ Public Class SUBRUBROS_ART
 
     ''' <summary>
     ''' If a column read fails, the fields before it are updated and the rest keep their old values,
-    ''' and no error reaches the caller.
+    ''' and the error reaches the caller.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -38,6 +38,7 @@ Public Class SUBRUBROS_ART
             RUBRO_ = NNInt16(r("RUBRO"))
             FACTOR_ = NNDecimal(r("FACTOR"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

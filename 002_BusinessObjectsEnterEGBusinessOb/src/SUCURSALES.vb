@@ -18,7 +18,8 @@ Public Class SUCURSALES
     End Sub
 
     ''' <summary>
-    ''' Errors are swallowed here, including the one from reading Rows(0) on an empty table.
+    ''' Errors are passed on to the caller here, including the one from reading Rows(0) on
+    ''' an empty table.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -28,6 +29,7 @@ Public Class SUCURSALES
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -34,8 +34,8 @@ Public Class TAREAS
     End Sub
 
     ''' <summary>
-    ''' An omitted row means Rows(0). An empty table or a failing read is swallowed, leaving some or
-    ''' all of the fields unchanged.
+    ''' An omitted row means Rows(0). An empty table or a failing read is passed on to the caller,
+    ''' leaving some or all of the fields unchanged.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -51,6 +51,7 @@ Public Class TAREAS
             ITEMS_ = NNInt16(r("ITEMS"))
             ORDEN_ = NNString(r("ORDEN"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

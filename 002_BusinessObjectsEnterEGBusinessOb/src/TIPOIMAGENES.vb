@@ -23,13 +23,14 @@ Public Class TIPOIMAGENES
         'Rutina que rellena los campos
         Try
             If r Is Nothing Then
-                ' No row given: row 0 is used and returned through ByRef. An empty table fails
-                ' here silently, leaving the fields unchanged.
+                ' No row given: row 0 is used and returned through ByRef. An empty table
+                ' throws here to the caller, leaving the fields unchanged.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -25,12 +25,13 @@ Public Class TIPOIMPRESION
         Try
             If r Is Nothing Then
                 ' Falls back to the first row, which the caller receives through ByRef; with no
-                ' rows the exception is swallowed and nothing changes.
+                ' rows the exception is passed on to the caller and nothing changes.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -23,12 +23,14 @@ Public Class TIPOMAQUINAS
         'Rutina que rellena los campos
         Try
             If r Is Nothing Then
-                ' Row 0 is used when none is passed; an empty table makes this fail silently.
+                ' Row 0 is used when none is passed; an empty table makes this throw to the
+                ' caller.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

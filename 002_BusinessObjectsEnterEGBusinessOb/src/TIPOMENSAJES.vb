@@ -30,6 +30,7 @@ Public Class TIPOMENSAJES
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

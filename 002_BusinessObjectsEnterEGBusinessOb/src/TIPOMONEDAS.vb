@@ -26,12 +26,14 @@ Public Class TIPOMONEDAS
             If r Is Nothing Then
                 r = Me.Rows(0)
             End If
-            ' A failed read leaves this and later fields unchanged, since the error is swallowed.
+            ' A failed read leaves this and later fields unchanged, and the error is passed on to
+            ' the caller.
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NUMMON_ = NNInt16(r.Item("NUMMON"))
             Me.TIPO_ = NNInt16(r.Item("TIPO"))
             Me.VALOR_ = NNDecimal(r.Item("VALOR"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

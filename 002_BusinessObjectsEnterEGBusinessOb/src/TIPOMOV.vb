@@ -30,8 +30,8 @@ Public Class TIPOMOV
         'Rutina que rellena los campos
         Try
             If r Is Nothing Then
-                ' With no row given, row 0 is used; an empty table fails silently, leaving the
-                ' fields unchanged.
+                ' With no row given, row 0 is used; an empty table throws to the caller,
+                ' leaving the fields unchanged.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
@@ -40,6 +40,7 @@ Public Class TIPOMOV
             Me.CTAEGR_ = NNString(r.Item("CTAEGR"))
             Me.CENCOS_ = NNInt16(r.Item("CENCOS"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

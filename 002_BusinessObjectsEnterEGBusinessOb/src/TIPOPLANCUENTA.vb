@@ -24,12 +24,13 @@ Public Class TIPOPLANCUENTA
         Try
             If r Is Nothing Then
                 ' Row 0 replaces a missing argument and reaches the caller via ByRef. If there are
-                ' no rows, the error is swallowed.
+                ' no rows, the error is passed on to the caller.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -23,13 +23,14 @@ Public Class TIPOSARANCELES
         'Rutina que rellena los campos
         Try
             If r Is Nothing Then
-                ' On an empty table Rows(0) throws and the Catch hides it, so the fields keep
-                ' their previous values.
+                ' On an empty table Rows(0) throws and the Catch passes it on to the caller,
+                ' so the fields keep their previous values.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -23,12 +23,13 @@ Public Class TIPOSCODRET
         'Rutina que rellena los campos
         Try
             If r Is Nothing Then
-                ' Without an argument, row 0 is read; no rows means a silent failure.
+                ' Without an argument, row 0 is read; no rows throws to the caller.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -35,7 +35,7 @@ Public Class TIPOSLAYOUT
         Try
             If r Is Nothing Then
                 ' No row given: row 0 is used and passed back through ByRef; an empty table is
-                ' silently ignored.
+                ' passed on to the caller.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
@@ -46,6 +46,7 @@ Public Class TIPOSLAYOUT
             Me.MODEL2_ = NNString(r.Item("MODEL2"))
             Me.PRINCI_ = NNInt16(r.Item("PRINCI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

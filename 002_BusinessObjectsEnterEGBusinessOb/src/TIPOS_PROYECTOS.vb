@@ -23,13 +23,14 @@ Public Class TIPOS_PROYECTOS
         'Rutina que rellena los campos
         Try
             If r Is Nothing Then
-                ' Row 0 when no row is passed, returned via ByRef; an empty table fails silently
-                ' with the fields untouched.
+                ' Row 0 when no row is passed, returned via ByRef; an empty table throws to the
+                ' caller with the fields untouched.
                 r = Me.Rows(0)
             End If
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -26,10 +26,11 @@ Public Class TIPO_CASH
                 r = Me.Rows(0)
             End If
             ' A read failure stops the copy, leaving this and later fields as they were; the Catch
-            ' hides it.
+            ' passes it on to the caller.
             Me.NUMERO_ = NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

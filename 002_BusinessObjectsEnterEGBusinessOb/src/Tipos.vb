@@ -28,15 +28,15 @@ Public Class UNIDADES : Inherits Tabla
     ''' ByRef, a caller who passes an empty variable gets that first row back in it.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Any failure is swallowed, including Rows(0) on an empty table. Fields read before
-        ' the failing column keep their new values and the rest keep their old ones, and the
-        ' caller gets no signal.
+        ' Any failure is passed on to the caller, including Rows(0) on an empty table.
+        ' Fields read before the failing column keep their new values and the rest keep
+        ' their old ones.
         Try
             If r Is Nothing Then r = Rows(0)
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -73,7 +73,7 @@ Public Class TIPO_TARJETA : Inherits Tabla
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -117,7 +117,7 @@ Public Class UNIDADNEGOCIO : Inherits Tabla
             EMPRES_ = NNInt16(r("EMPRES"))
             CTACOS_ = NNString(r("CTACOS"))
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)
@@ -156,7 +156,7 @@ Public Class TIPO_PAGO : Inherits Tabla
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -193,7 +193,7 @@ Public Class UBICACIONES_ART : Inherits Tabla
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -223,7 +223,7 @@ Public Class TIPO_PRODUCTO : Inherits Tabla
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -273,7 +273,7 @@ Public Class TRANSPORTES : Inherits Tabla
             LOCALI_ = NNString(r("LOCALI"))
             TELEFO_ = NNString(r("TELEFO"))
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -313,6 +313,7 @@ Public Class TIPO_HOJA : Inherits Tabla
             NUMERO_ = NNInt16(r("NUMERO"))
             NOMBRE_ = NNString(r("NOMBRE"))
         Catch exc As Exception
+            Throw
         End Try
     End Sub
     Public Sub New(Optional ByRef ENr As Entorno = Nothing)
@@ -372,7 +373,7 @@ Public Class TIPO_RELACIONES : Inherits Tabla
             TIPCUE_ = NNInt16(r("TIPCUE"))
 
         Catch exc As Exception
-
+            Throw
         End Try
     End Sub
 

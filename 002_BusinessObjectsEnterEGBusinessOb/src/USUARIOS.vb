@@ -44,7 +44,8 @@ Public Class USUARIOS
     End Sub
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Failures are swallowed, and fields set before the failing column keep their new values.
+        ' Failures are passed on to the caller, and fields set before the failing column keep
+        ' their new values.
         Try
             If r Is Nothing Then
                 ' An empty table makes Rows(0) throw, leaving every field unchanged. Because r is
@@ -64,6 +65,7 @@ Public Class USUARIOS
             Me.DEPOSI_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt16(r.Item("DEPOSI"))
             Me.EMAIL_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("EMAIL"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

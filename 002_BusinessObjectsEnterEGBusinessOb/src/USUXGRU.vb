@@ -27,6 +27,7 @@ Public Class USUXGRU
             Me.USUARI_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt32(r.Item("USUARI"))
             Me.GRUPO_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt32(r.Item("GRUPO"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

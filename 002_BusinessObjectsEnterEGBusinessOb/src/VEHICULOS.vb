@@ -27,8 +27,8 @@ Public Class VEHICULOS
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
-            ' On an empty table Rows(0) throws, the Catch swallows it, and the fields keep their
-            ' previous values.
+            ' On an empty table Rows(0) throws, the Catch passes it on to the caller, and the
+            ' fields keep their previous values.
             If r Is Nothing Then
                 r = MyBase.Rows(0)
             End If
@@ -37,6 +37,7 @@ Public Class VEHICULOS
             Me.PATALO_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("PATALO"))
             Me.DESCRI_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("DESCRI"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -27,6 +27,7 @@ Public Class VEHXTRA
             Me.NUMTRA_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt32(r.Item("NUMTRA"))
             Me.NUMVEH_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt16(r.Item("NUMVEH"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -43,7 +43,8 @@ Public Class VENDEDORES
     End Sub
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
-        ' Failures are swallowed, and fields set before the failing column keep their new values.
+        ' Failures are passed on to the caller, and fields set before the failing column keep
+        ' their new values.
         Try
             If r Is Nothing Then
                 ' An empty table makes Rows(0) throw, leaving every field unchanged. Because r is
@@ -63,6 +64,7 @@ Public Class VENDEDORES
             Me.PRODUC_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("PRODUC"))
             Me.ZONA_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("ZONA"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -21,14 +21,15 @@ Public Class ZONAS
 
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
-            ' On an empty table Rows(0) throws, the Catch swallows it, and NUMERO_ and NOMBRE_
-            ' stay unchanged.
+            ' On an empty table Rows(0) throws, the Catch passes it on to the caller, and
+            ' NUMERO_ and NOMBRE_ stay unchanged.
             If r Is Nothing Then
                 r = MyBase.Rows(0)
             End If
             Me.NUMERO_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNInt16(r.Item("NUMERO"))
             Me.NOMBRE_ = Comunes.Enter.Util.Comunes.FuncionesComunes.NNString(r.Item("NOMBRE"))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

@@ -105,9 +105,8 @@ Public Class ARTICULOS
 
     ''' <summary>
     ''' With no row given, this reads Rows(0), and because r is ByRef that row is handed back to the
-    ''' caller. Any exception is swallowed, including the one from an empty table. Fields read
-    ''' before the failure keep their new values and later ones keep their old values, and the
-    ''' caller is not told.
+    ''' caller. Any exception is passed on to the caller, including the one from an empty table.
+    ''' Fields read before the failure keep their new values and later ones keep their old values.
     ''' </summary>
     Public Overrides Sub SetProperty(Optional ByRef r As DataRow = Nothing)
         Try
@@ -154,6 +153,7 @@ Public Class ARTICULOS
             BONIFI_ = NNDecimal(r("BONIFI"))
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
