@@ -23,6 +23,7 @@ Public Class BusinessMaker
 
     Private Sistemas_() As Sistema
     Private SistemasCount_ As Integer
+    Private ReadOnly SistemasLock As New Object
 
     ''' <summary>
     ''' The file name is appended directly, so APP_PATH must already end with a path separator.
@@ -183,9 +184,11 @@ Public Class BusinessMaker
             S = New Sistema(E)
             RemoteObject = S
             RemotingServices.Marshal(RemoteObject, Name)
-            ReDim Preserve Sistemas_(SistemasCount_)
-            Sistemas_(SistemasCount_) = S
-            SistemasCount_ = SistemasCount_ + 1
+            SyncLock SistemasLock
+                ReDim Preserve Sistemas_(SistemasCount_)
+                Sistemas_(SistemasCount_) = S
+                SistemasCount_ = SistemasCount_ + 1
+            End SyncLock
         Else
             Name = ""
             E = Nothing
