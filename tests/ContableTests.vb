@@ -29,6 +29,12 @@ Public Class ContableTests
         Assert.Equal("ARTICULO UNO", destino.Query("select descri from articulos where codigo = 'A1'").Rows(0)(0))
         Assert.Equal("20-12345678-6", destino.Query("select c.cuit from cuentas c join movcontables m on m.ctacte = c.numint").Rows(0)(0))
         Assert.Equal(1, destino.GetNumber("select count(*) from movserialescontables where asient = 1"))
+
+        ' Sin lista de precios ni responsable conocido tambien se copia.
+        en.Query("update movcontables set lispre = 0 where asient = 1")
+        en.Query("update asientos set respon = 99 where numero = 1")
+        ctb.GetMovContable(1, ds, True)
+        Assert.Equal(2, ctb.SaveMovContables(ds, destino))
     End Sub
 
     <Fact>

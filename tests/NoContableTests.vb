@@ -20,11 +20,15 @@ Public Class NoContableTests
         ' El origen cambia la cantidad y agrega un item: ModificoTran los lleva al destino.
         en.Query("update detmovnoconart set cantid = 5 where numint = 1")
         en.Query("insert into detmovnoconart (numint, numero, orden, cantid, codart, ctrcom, cencos) values (2, 1, 2, 1, 'A2', 2, 1)")
-        ds = Nothing
         Call New NoContable(en).GetMovNoContable(1, ds)
         Assert.True(New NoContable(en).ModificoTran(ds, destino, nuevo))
         Assert.Equal(5D, destino.Query("select cantid from detmovnoconart where codart = 'A1'").Rows(0)(0))
         Assert.Equal(2, destino.GetNumber("select count(*) from detmovnoconart where numero = 1"))
+
+        ' Sin lista de precios, vendedor ni responsable conocidos tambien se copia.
+        en.Query("update movnocontables set lispre = 0, vended = 0, respon = 99 where numint = 1")
+        Call New NoContable(en).GetMovNoContable(1, ds)
+        Assert.Equal(2, New NoContable(en).SaveMovNoContables(ds, destino))
     End Sub
 
     <Fact>

@@ -47,6 +47,8 @@ Public Class ServiciosTests
         For i As Integer = 0 To filas.GetUpperBound(0)
             en.Query("insert into transacciones (numero, numpla, accion, pknume, estado, evento, fecha) values (" & filas(i, 0) & ", " & filas(i, 1) & ", '" & filas(i, 2) & "', " & filas(i, 3) & ", 1, 0, current_date)")
         Next
+        ' La 5 ya habia fallado (estado 3): cancelada ahora, pasa a 4 igual que una nueva.
+        en.Query("update transacciones set estado = 3 where numero = 5")
         en.Query("update movnocontables set fecanu = '2026-12-05' where numint = 1")
         Seccion("TRANSFERENCIAS", "Server=localhost", "Base=" & origen, "User=EGSERVER", "Dias=3")
 

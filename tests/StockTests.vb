@@ -17,6 +17,13 @@ Public Class StockTests
         Assert.Equal("A1", destino.Query("select articu from det_mov_articulos where nroint = 1").Rows(0)(0))
         Assert.Equal("SN-2", destino.Query("select s.serial from seriales s join movserialesart m on m.nroser = s.numint").Rows(0)(0))
         Assert.Equal(1, destino.GetNumber("select count(*) from usuarios where login = 'ADMIN'"))
+
+        ' Otro deposito con los mismos numeros de origen y sin responsable: su item se enlaza a si
+        ' mismo, no al del primer movimiento.
+        en.Query("update mov_articulos set nrodep = 2, respon = 99 where nroint = 1")
+        Call New Stock(en).GetMovStock(1, ds)
+        Assert.Equal(2, New Stock().SaveMovStock(ds, destino))
+        Assert.Equal(2, destino.GetNumber("select ctrcom from det_mov_articulos where nroint = 2"))
     End Sub
 
     <Fact>
