@@ -49,7 +49,7 @@ Public Class AsistenteTests
         limpiar.Add("Eliminar Artículos.")
         limpiar.Add("Eliminar Clientes/Proveedores.")
         Dim antes As String = Environment.CurrentDirectory
-        Environment.CurrentDirectory = Path.Combine(Raiz(), "001_Asistente")
+        Environment.CurrentDirectory = Path.Combine(Raiz(), "Asistente")
         Try
             Assert.True(New Entorno().Backup("localhost", origen, "SYSDBA", ClaveSysdba, "localhost", destino, "SYSDBA", ClaveSysdba, True, limpiar, ini, "NUEVA"))
         Finally

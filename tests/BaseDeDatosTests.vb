@@ -76,7 +76,7 @@ Public Class BaseDeDatosTests
         Using cn As New FirebirdSql.Data.FirebirdClient.FbConnection(New UtilData.Enter.Util.Data.SQL().GetConnectionString("localhost", ruta, "SYSDBA", ClaveSysdba))
             cn.Open()
             For Each script As String In {"Limpieza_General.sql", "Limpieza_Articulos.sql", "Limpieza_Cuentas.sql"}
-                For Each linea As String In File.ReadAllLines(Path.Combine(Raiz(), "001_Asistente", script))
+                For Each linea As String In File.ReadAllLines(Path.Combine(Raiz(), "Asistente", script))
                     Assert.NotEqual("", linea)
                     Using cmd As New FirebirdSql.Data.FirebirdClient.FbCommand(linea, cn)
                         cmd.ExecuteNonQuery()

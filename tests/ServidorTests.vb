@@ -3,7 +3,7 @@ Imports IBusinessObjects
 Imports Comunes
 
 ''' <summary>
-''' El servidor de remoting (007_EGServer) arrancado en un puerto libre de 127.0.0.1, con un
+''' El servidor de remoting (EGServer) arrancado en un puerto libre de 127.0.0.1, con un
 ''' Bases.ini propio, y los clientes Servidor y CacheDataPage de Comunes.
 ''' </summary>
 Public Class ServidorFixture
@@ -26,7 +26,7 @@ Public Class ServidorFixture
 
         Dim carpeta As String = Path.Combine(Path.GetTempPath(), "egserver" & Guid.NewGuid.ToString)
         Directory.CreateDirectory(carpeta)
-        For Each f As String In Directory.GetFiles(Path.Combine(Raiz(), "007_EGServer", "bin"))
+        For Each f As String In Directory.GetFiles(Path.Combine(Raiz(), "EGServer", "bin"))
             File.Copy(f, Path.Combine(carpeta, Path.GetFileName(f)))
         Next
         File.WriteAllText(Path.Combine(carpeta, "EGServer.exe.config"), "<configuration><appSettings><add key=""Puerto"" value=""" & puerto & """ /></appSettings></configuration>")
