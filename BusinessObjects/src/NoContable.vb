@@ -19,7 +19,7 @@ Public Class NoContable
     Public Sub GetMovNoContable(ByVal nInt As Integer, ByRef ds As System.Data.DataSet)
         ' ds is ByRef, so a caller passing Nothing receives a new data set; an existing one is
         ' cleared first.
-        If ds Is Nothing Then ds = New DataSet Else ds.Reset()
+        If ds Is Nothing Then ds = New DataSet Else ds.Tables.Clear()
         Dim o As New MOVNOCONTABLES(EN)
         o.NUMINT_ = nInt
         If o.Validar Then
