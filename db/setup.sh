@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Prepara el servidor Firebird de la suite (como root): lo instala donde falta, deja cargar la
 # biblioteca UDF ib_udf, lo arranca y espera a que responda, y deja las claves que el codigo
-# trae fijas: SYSDBA con '<db-password>' (Asistente) y el usuario de Bases.ini de
+# espera: SYSDBA con '<db-password>' (App.config del Asistente) y el usuario de Bases.ini de
 # BusinessMaker/Servicios con '<DB_PASSWORD>'. Correrlo dos veces no hace dano.
 set -euo pipefail
 USUARIO_BM=${USUARIO_BM:-EGSERVER}

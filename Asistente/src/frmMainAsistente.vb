@@ -13,6 +13,10 @@ Public Class frmMainAsistente
     Private Trabajo As String
     Private dtImp As DataTable
     Private dtImputa As DataTable
+    ' Cuenta de administrador de Firebird con la que se prueban, copian y leen las bases: claves
+    ' Usuario y Clave del Asistente.exe.config.
+    Private ReadOnly Usuario As String = Configuration.ConfigurationManager.AppSettings("Usuario")
+    Private ReadOnly Clave As String = Configuration.ConfigurationManager.AppSettings("Clave")
 
     ''' <summary>
     ''' Carga general de controles y variables del formulario.
@@ -66,7 +70,7 @@ Public Class frmMainAsistente
     ''' Conexión al Server activo.
     ''' </summary>
     Private Sub cmdProbar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdProbar.Click
-        If EN.Probar(txtServer.Text, txtDataBase.Text, "SYSDBA", "<db-password>") Then
+        If EN.Probar(txtServer.Text, txtDataBase.Text, Usuario, Clave) Then
             MsgBox("Conexión exitosa !", MsgBoxStyle.Information)
         Else
             MsgBox("No se pudo conectar al destino !", MsgBoxStyle.Exclamation)
@@ -127,7 +131,7 @@ Public Class frmMainAsistente
                 End If
                 ' Source is txtServer/txtDataBase and destination is txtBakSer/txtBakBas; txtPath
                 ' and txtBakNom are passed so a new company can be registered under that name.
-                If EN.Backup(txtServer.Text, txtDataBase.Text, "SYSDBA", "<db-password>", txtBakSer.Text, txtBakBas.Text, "SYSDBA", "<db-password>", optNueva.Checked, colalm, txtPath.Text, txtBakNom.Text) Then
+                If EN.Backup(txtServer.Text, txtDataBase.Text, Usuario, Clave, txtBakSer.Text, txtBakBas.Text, Usuario, Clave, optNueva.Checked, colalm, txtPath.Text, txtBakNom.Text) Then
                     MsgBox("Backup terminado con éxito !", MsgBoxStyle.Information)
                     If optNueva.Checked Then
                         Me.Invoke(New MethodInvoker(AddressOf CargoBases)) 'Recargo la base para mostrar la nueva.
@@ -137,9 +141,9 @@ Public Class frmMainAsistente
                 End If
                 colalm = Nothing
             Case "Estructura_Solo_Ver" 'Solo mostrar
-                EN.VerEstructura(txtServer.Text, txtDataBase.Text, "SYSDBA", "<db-password>", True)
+                EN.VerEstructura(txtServer.Text, txtDataBase.Text, Usuario, Clave, True)
             Case "Estructura_Actualizar" 'Actualizo
-                EN.VerEstructura(txtServer.Text, txtDataBase.Text, "SYSDBA", "<db-password>", False)
+                EN.VerEstructura(txtServer.Text, txtDataBase.Text, Usuario, Clave, False)
         End Select
     End Sub
     ''' <summary>
@@ -245,7 +249,7 @@ Public Class frmMainAsistente
         End If
         ' GetXML runs on the UI thread; the whole panel is disabled while it works.
         TableLayoutPanel1.Enabled = False
-        If EN.GetXML(txtServer.Text, txtDataBase.Text, "SYSDBA", "<db-password>") Then
+        If EN.GetXML(txtServer.Text, txtDataBase.Text, Usuario, Clave) Then
             MsgBox("Listo!", MsgBoxStyle.Information)
         Else
             MsgBox("No se pudo generar.", MsgBoxStyle.Critical)
@@ -272,8 +276,8 @@ Public Class frmMainAsistente
         ' selected base is used.
         EN.Server = txtServer.Text
         EN.Base = txtDataBase.Text
-        EN.User = "SYSDBA"
-        EN.Pass = "<db-password>"
+        EN.User = Usuario
+        EN.Pass = Clave
         Try
             EN.Conectar()
             Dim Ctb As Contable = New Contable(EN)
@@ -328,8 +332,8 @@ Public Class frmMainAsistente
         End If
         EN.Server = txtServer.Text
         EN.Base = txtDataBase.Text
-        EN.User = "SYSDBA"
-        EN.Pass = "<db-password>"
+        EN.User = Usuario
+        EN.Pass = Clave
         Try
             EN.Conectar()
             Dim Ctb As Contable = New Contable(EN)
@@ -346,8 +350,8 @@ Public Class frmMainAsistente
     Private Sub cmdConsultaImp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConsultaImp.Click
         EN.Server = txtServer.Text
         EN.Base = txtDataBase.Text
-        EN.User = "SYSDBA"
-        EN.Pass = "<db-password>"
+        EN.User = Usuario
+        EN.Pass = Clave
         Try
             EN.Conectar()
             Dim Ctb As Contable = New Contable(EN)
@@ -375,8 +379,8 @@ Public Class frmMainAsistente
     Private Sub cmdGrabarImp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabarImp.Click
         EN.Server = txtServer.Text
         EN.Base = txtDataBase.Text
-        EN.User = "SYSDBA"
-        EN.Pass = "<db-password>"
+        EN.User = Usuario
+        EN.Pass = Clave
         Try
             EN.Conectar()
             Dim cb As Contable = New Contable(EN)
@@ -410,8 +414,8 @@ Public Class frmMainAsistente
     Private Sub CargoDatosEmpresa()
         EN.Server = txtServer.Text
         EN.Base = txtDataBase.Text
-        EN.User = "SYSDBA"
-        EN.Pass = "<db-password>"
+        EN.User = Usuario
+        EN.Pass = Clave
         Try
             EN.Conectar()
             ' The incremental lookups below go through Sis, so it shares this connection.
@@ -478,8 +482,8 @@ Public Class frmMainAsistente
     Private Sub cmdGuardar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGuardar.Click
         EN.Server = txtServer.Text
         EN.Base = txtDataBase.Text
-        EN.User = "SYSDBA"
-        EN.Pass = "<db-password>"
+        EN.User = Usuario
+        EN.Pass = Clave
         Try
             EN.Conectar()
             ' Los campos que CargoDatosEmpresa muestra vuelven a la empresa 1; el resto queda igual.
