@@ -45,6 +45,16 @@ Public Class BaseDeDatosTests
         Assert.True(v.Eliminar())
         Assert.False(v.Validar())
         Assert.Equal(1, en.GetNumber("select count(*) from seriales"))
+
+        ' Una imagen se guarda y se lee entera.
+        Dim img As New IMAGENES(en)
+        img.TIPO_ = 1
+        img.IMAGEN_ = {137, 80, 78, 71, 0, 255}
+        Assert.True(img.Agregar())
+        Dim leida As New IMAGENES(en)
+        leida.NUMERO_ = CInt(img.Rows(0)("NUMERO"))
+        Assert.True(leida.Validar())
+        Assert.Equal(New Byte() {137, 80, 78, 71, 0, 255}, leida.IMAGEN_)
     End Sub
 
     <Fact>

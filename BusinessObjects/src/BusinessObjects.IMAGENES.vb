@@ -15,7 +15,7 @@ Public Class IMAGENES
   Public TIPO_ As Int16
   Public NOMBRE_ As String
   Public PATORI_ As String
-  Public IMAGEN_ As Byte
+  Public IMAGEN_ As Byte()
 
 #End Region
 
@@ -41,7 +41,7 @@ Public Class IMAGENES
       TIPO_ = NNInt16(r("TIPO"))
       NOMBRE_ = NNString(r("NOMBRE"))
       PATORI_ = NNString(r("PATORI"))
-      IMAGEN_ = NNByte(r("IMAGEN"))
+      IMAGEN_ = TryCast(r("IMAGEN"), Byte())
     Catch ex As Exception
       Throw
     End Try
@@ -71,7 +71,7 @@ Public Class IMAGENES
     ' throw.
     Columns("PATORI").MaxLength = 250
     PATORI_ = ""
-    Columns.Add("IMAGEN", System.Type.GetType("System.Byte"))
+    Columns.Add("IMAGEN", System.Type.GetType("System.Byte[]"))
     Columns("IMAGEN").AllowDBNull = True
     Dim cc() As DataColumn
     ReDim Preserve cc(0)
