@@ -298,12 +298,13 @@ Public Class SQL
 
     Private Sub DoBackup()
         ' Any failure ends the thread after the message box, so the polling loop in BackUp still
-        ' exits and the restore is skipped.
+        ' exits and the restore is skipped; CancelarHilo stops the rest of the copy, as a cancel does.
         Try
             FbBack.Execute()
             BackupOk = True
         Catch ex As Exception
             MsgBox("Ha ocurrido un error al leer la base de datos.", MsgBoxStyle.Critical)
+            CancelarHilo = True
         End Try
     End Sub
 
@@ -312,6 +313,7 @@ Public Class SQL
             FbRest.Execute()
         Catch ex As Exception
             MsgBox("Ha ocurrido un error al leer el backup y no se podrá restaurar.", MsgBoxStyle.Critical)
+            CancelarHilo = True
         End Try
     End Sub
 
